@@ -1,0 +1,50 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Friend WithEvents OpenFileDialog As OpenFileDialog
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents SerialPortToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetupToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CommandToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents NodeDisplayBox As PictureBox
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem6 As ToolStripMenuItem
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem7 As ToolStripMenuItem
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem8 As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox4 As ToolStripComboBox
+    Friend WithEvents Timer2 As Timer
+    Friend WithEvents ToolTip3 As ToolTip
+    Friend WithEvents LanguageToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EnglishToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents GermanToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DirectoryEntry1 As DirectoryServices.DirectoryEntry
+    Friend WithEvents ViewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MessagesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents LogoDisplayBox As PictureBox
+    Friend WithEvents ChirpMonitorToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckBox1 As CheckBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents DDoDiagnosticsToolStripMenuItem4 As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox2 As ToolStripComboBox
+    Friend WithEvents FrenchToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UserManualToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents LearnInButton As Button
+    Friend WithEvents NederlandsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+End Class

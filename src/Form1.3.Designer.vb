@@ -1,0 +1,53 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents JoinNetworkExternallyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents RequestLocalSIDMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TestNodeZWaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlarmZWaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlarmStopZWaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FaultZWaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetRMIDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetMonitorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents E8ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents E6ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents E2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents D1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents DisableDataSaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InstallerButton As System.Windows.Forms.Button
+    Friend WithEvents SearchButton As System.Windows.Forms.Button
+    Friend WithEvents HealthButton As System.Windows.Forms.Button
+    Friend WithEvents InstallerDisplayBox As System.Windows.Forms.PictureBox
+    Friend WithEvents InstallerDetailsLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteDetailsLabel As System.Windows.Forms.Label
+    Friend WithEvents InstallerNameLabel As System.Windows.Forms.Label
+    Friend WithEvents InstallerCompanyLabel As System.Windows.Forms.Label
+    Friend WithEvents InstallerCountryLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteCityLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteAddressLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteNameLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteOwnerLabel As System.Windows.Forms.Label
+    Friend WithEvents SitePostCodeLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteCountryLabel As System.Windows.Forms.Label
+    Friend WithEvents SiteDateLabel As System.Windows.Forms.Label
+    Friend WithEvents InstallerOkButton As System.Windows.Forms.Button
+    Friend WithEvents InstallerCancelButton As System.Windows.Forms.Button
+    Friend WithEvents InstallerNameText As System.Windows.Forms.TextBox
+    Friend WithEvents InstallerCompanyText As System.Windows.Forms.TextBox
+    Friend WithEvents InstallerCountryText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteCityText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteAddressText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteNameText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteOwnerText As System.Windows.Forms.TextBox
+    Friend WithEvents SitePostCodeText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteCountryText As System.Windows.Forms.TextBox
+    Friend WithEvents SiteDateText As System.Windows.Forms.TextBox
+    Friend WithEvents HealthDisplayBox As System.Windows.Forms.PictureBox
+    Friend WithEvents HealthCancelButton As System.Windows.Forms.Button
+    Friend WithEvents HealthOkButton As System.Windows.Forms.Button
+    Friend WithEvents InstallerCountryList As System.Windows.Forms.ComboBox
+End Class
