@@ -718,7 +718,7 @@ Partial Public Class Form1
         SerialPort1.Close()
     End Sub
 
-    Private Sub set_port(ByVal port As String)
+    Public Sub set_port(ByVal port As String)
         Dim data As Byte()
         Dim buf_index As Integer
         Dim Current_Time As DateTime

@@ -173,6 +173,16 @@ Partial Public Class Form1
         Public Country As String
     End Structure
 
+    Public Structure SiteDetails
+        Public Name As String
+        Public Address As String
+        Public City As String
+        Public Country As String
+        Public PostCode As String
+        Public Owner As String
+        Public CreatedDate As Date
+    End Structure
+
     '-------------------------------------------------------------
     '-----Software update section start---------------------------
     '-------------------------------------------------------------

@@ -116,12 +116,6 @@ Partial Public Class Form1
     Public Remote_Map As ULong
 
     'Position holding variables - for labels & Name etc
-    Private loc_y_ref As Integer
-    Private loc_x_offset As Integer
-    Private loc_y_offset As Integer
-    Private scroll_offset As Integer
-    Private label_offset As Integer
-    Private cols As Integer
 
     'Position holding variables for main scroll bar
 

@@ -150,6 +150,21 @@ Module Module1
 
     Public TESTING As Boolean = False
     Public CAL_TEST As Boolean = False
+    Public ValidMessageFlag As Boolean = False
+    Public Chirp_Count As Integer = 0
+
+    ''' <summary>
+    ''' Gives the number of node status frames ("chirps") received since the previous call and
+    ''' starts counting again; -1 while the port is closed.
+    ''' </summary>
+    Public Sub GetValue(ByRef value As Integer)
+        If SerialPort1 Is Nothing OrElse Not SerialPort1.IsOpen Then
+            value = -1
+        Else
+            value = Chirp_Count
+        End If
+        Chirp_Count = 0
+    End Sub
 
 
     'Initialise Faults for diffrent devices
