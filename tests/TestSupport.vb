@@ -1,0 +1,67 @@
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: Apartment(ApartmentState.STA)>
+
+''' <summary>
+''' What the tests share: the program's own forms (its default instances), a closer for the
+''' message boxes the program shows, a wait that keeps the message loop running, and access to
+''' the forms' private members.
+''' </summary>
+Public Module TestSupport
+    Public Messages As New List(Of String)
+    Public Answer As DialogResult = DialogResult.No
+    Private WithEvents Closer As New System.Windows.Forms.Timer With {.Interval = 50}
+
+    Public ReadOnly Property Main As Form1
+        Get
+            Return MyProject.Forms.Form1
+        End Get
+    End Property
+
+    ' Closes each message box as soon as it is open, answering it with Answer, and keeps its text.
+    Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
+        For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If box.GetType().Name = "MessageBoxForm" AndAlso box.Visible Then
+                Messages.Add(box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                box.DialogResult = Answer
+            End If
+        Next
+    End Sub
+
+    Public Sub CloseMessageBoxes()
+        Messages.Clear()
+        Closer.Start()
+    End Sub
+
+    ' Runs the message loop until the condition holds or the time is up.
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 10) As Boolean
+        Dim till As Date = Date.Now.AddSeconds(seconds)
+        Do Until condition() OrElse Date.Now > till
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Return condition()
+    End Function
+
+    Public Sub Pause(ByVal seconds As Double)
+        WaitFor(Function() False, seconds)
+    End Sub
+
+    Public Function Member(ByVal target As Object, ByVal name As String) As MemberInfo
+        Dim type As Type = If(TypeOf target Is Type, DirectCast(target, Type), target.GetType())
+        Return type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.FlattenHierarchy)(0)
+    End Function
+
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return DirectCast(Member(target, name), MethodInfo).Invoke(If(TypeOf target Is Type, Nothing, target), args)
+    End Function
+
+    Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
+        Dim found As MemberInfo = Member(target, name)
+        If TypeOf found Is PropertyInfo Then
+            Return DirectCast(found, PropertyInfo).GetValue(target)
+        End If
+        Return DirectCast(found, FieldInfo).GetValue(target)
+    End Function
+End Module
