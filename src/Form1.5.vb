@@ -52,7 +52,7 @@ Partial Public Class Form1
             Dim Str As String
             Dim Dbm As Integer
             Dim Res As New ResourceHandler
-            Str = Space(2) + Res.GetTranslatedString("Node") + ":" + Space(1) + CStr(Node(current_tooltipbox_index)) + ". " + NodeLocation(current_tooltipbox_index)
+            Str = Space(2) + Res.GetTranslatedString("Node") + ":" + Space(1) + CStr(Node(current_tooltipbox_index)) + ". " + NodeLocation(Node(current_tooltipbox_index))
 
 
             ToolTipBox.Controls(1).Text = Str

@@ -344,7 +344,7 @@ Partial Public Class Form1
             SiteCountryList.Text = NetSite.Country
             SitePostCodeText.Text = NetSite.PostCode
             SiteOwnerText.Text = NetSite.Owner
-            SiteDateTimePicker.Text = NetSite.CreatedDate
+            SiteDateTimePicker.Value = NetSite.CreatedDate
         End If
 
         InstallerDisplayBoxShow(True)
@@ -418,7 +418,7 @@ Partial Public Class Form1
         SiteCountryList.Text = ""
         SitePostCodeText.Text = ""
         SiteOwnerText.Text = ""
-        SiteDateTimePicker.Text = System.DateTime.Now
+        SiteDateTimePicker.Value = System.DateTime.Now
     End Sub
     ''' <summary>
     ''' The installer and health panels are exclusive; showing one hides the other.
