@@ -71,6 +71,7 @@ Partial Public Class Form1
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Static TickCount As Int32 = 0
         Dim ploss As Int32
+        read_serial()
         For i = 0 To PctArray.Length - 1
             If PctArray(i).Tested_Status_Period <> -1 Then
                 PctArray(i).Tested_Status_Period += 1

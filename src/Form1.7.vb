@@ -738,7 +738,6 @@ Partial Public Class Form1
         SerialPort1.Parity = Ports.Parity.None
         SerialPort1.StopBits = Ports.StopBits.One
         SerialPort1.ReadTimeout = 250
-        SerialPort1.ReceivedBytesThreshold = 10
 
         SerialPort1.Open()
         If SerialPort1.IsOpen Then

@@ -193,4 +193,14 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ' The Language menu: ResourceHandler answers in the chosen language from then on; English is
+    ' the neutral texts.
+    Private Sub LanguageItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EnglishToolStripMenuItem.Click, GermanToolStripMenuItem.Click, FrenchToolStripMenuItem.Click, NederlandsToolStripMenuItem.Click
+        Dim languages As New Dictionary(Of ToolStripMenuItem, String) From {{EnglishToolStripMenuItem, ""}, {GermanToolStripMenuItem, "de"}, {FrenchToolStripMenuItem, "fr"}, {NederlandsToolStripMenuItem, "nl"}}
+        ResourceHandler.Language = New Globalization.CultureInfo(languages(sender))
+        For Each item As ToolStripMenuItem In languages.Keys
+            item.Checked = item Is sender
+        Next
+    End Sub
+
 End Class

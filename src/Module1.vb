@@ -106,6 +106,7 @@ Module Module1
     Public NormalMessageBarrier As String = "======================================="
     Public SniffedMessageBarrier As String = "**********************************************************"
     Public node_timeout As Integer = 185
+    Public status_timeout As Integer = 30           'seconds a node event stays on its panel
     ''' <summary>
     ''' Declared without As, so this field is an Object holding a Boolean.
     ''' </summary>
@@ -775,7 +776,7 @@ Module Module1
         Dim network As String = ""
         Dim isregistered As Boolean = False
         Try
-
+            If Not Directory.Exists(network_directory) Then Directory.CreateDirectory(network_directory)
             If Not File.Exists(network_registry_file) Then
                 ' Create a file to write to.
                 Using sw As StreamWriter = File.CreateText(network_registry_file)

@@ -8,6 +8,18 @@ Imports System.Threading
 ''' message boxes the program shows, a wait that keeps the message loop running, and access to
 ''' the forms' private members.
 ''' </summary>
+<SetUpFixture>
+Public Class ProgramStart
+    ' The program's main window is shown once, as the start shows it; its startup message box
+    ' is answered by the closer.
+    <OneTimeSetUp>
+    Public Sub ShowMainWindow()
+        CloseMessageBoxes()
+        Main.Show()
+        WaitFor(Function() Messages.Count > 0, 10)
+    End Sub
+End Class
+
 Public Module TestSupport
     Public Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.No
@@ -51,6 +63,28 @@ Public Module TestSupport
     Public Function Member(ByVal target As Object, ByVal name As String) As MemberInfo
         Dim type As Type = If(TypeOf target Is Type, DirectCast(target, Type), target.GetType())
         Return type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.FlattenHierarchy)(0)
+    End Function
+
+    ' Ends an open progress dialog with its OK button, as the user does.
+    Public Sub EndDialog()
+        If MyProject.Forms.Form4.Visible Then
+            message_end = True
+            WaitFor(Function() MyProject.Forms.Form4.Button1.Enabled, 5)
+            MyProject.Forms.Form4.Button1.PerformClick()
+        End If
+    End Sub
+
+    ' Hands the bytes to the program's own reader, as the serial poll does.
+    Public Sub Receive(ParamArray bytes() As Integer)
+        Main.serial_receive(bytes.Select(Function(b) CByte(b)).ToArray())
+    End Sub
+
+    Public Function SlotOf(ByVal sid As Integer) As Integer
+        Return Array.IndexOf(Main.Node, sid)
+    End Function
+
+    Public Function Panel(ByVal sid As Integer) As Form1.MyPictureBox
+        Return DirectCast(GetPrivate(Main, "PctArray"), Form1.MyPictureBox())(SlotOf(sid))
     End Function
 
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
