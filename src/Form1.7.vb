@@ -549,7 +549,7 @@ Partial Public Class Form1
 
 
             Dim printhandler As New Mesh_Monitor_Utility.W2MM.PrintHandler()
-            printhandler.PrintNetworkToPdf(lastnetworkhistoryfile)
+            printhandler.PrintNetworkToPdfWithPrinterSearch()
 
             TimeOut = DateTime.Now
             ' This fixed 5-second wait always runs between creating the PDF and merging it.

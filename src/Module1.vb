@@ -889,7 +889,7 @@ Module Module1
                 path = filename & ".pdf"
                 If Not File.Exists(path) Then
                     Dim printer As New W2MM.PrintHandler
-                    printer.CreatePdfHistoryDocument(path)
+                    printer.CreatePdfHistoryDocumentWithPrinterSearch(path)
 
                 End If
                 networkhistoryfile = path

@@ -183,8 +183,6 @@ Public Class ReceiveTests
 
     <Test>
     Public Sub NetworksHeardInASearchAreCountedAndTheCountdownEndsIt()
-        network_directory = Path.Combine(Path.GetTempPath(), "w2mm-search")
-        network_registry_file = Path.Combine(network_directory, "Network_Registry.lst")
         MyProject.Forms.NetworkSearchForm.Show()
         External_Hacking = True
         Main.NetworkCounts = 0

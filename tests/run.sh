@@ -10,7 +10,7 @@ line=()
 [ -x stubs/monitor-line.sh ] && line=("$top/stubs/monitor-line.sh" -l /tmp/w2mm-monitor.log --)
 cd tests/bin/Debug/net48
 set +e
-"${line[@]}" xvfb-run -a -s "-screen 0 1400x1000x24" mono "$runner" MeshMonitorUtility.Tests.dll --noresult --workers=0 "$@" | tee /tmp/w2mm-tests.log
+"${line[@]}" xvfb-run -a -s "-screen 0 1400x1000x24" mono "$runner" MeshMonitorUtility.Tests.dll --noresult --workers=0 --inprocess "$@" | tee /tmp/w2mm-tests.log
 code=${PIPESTATUS[0]}
 summary=$(grep -m1 "Test Count:" /tmp/w2mm-tests.log)
 passed=$(echo "$summary" | sed -n 's/.*Passed: \([0-9]*\).*/\1/p')

@@ -846,7 +846,6 @@ Namespace W2MM
                     g.DrawImage(My.Resources.ReportFirstPage, New RectangleF(New Point(e.MarginBounds.X, e.MarginBounds.Y), New Size(e.MarginBounds.Width, e.MarginBounds.Height)), rect, GraphicsUnit.Pixel)
                     ' Produces a single page with only the background image. HasMorePages is left
                     ' false.
-                    g.Dispose()
 
                     'no need for more data each document has just one page
                     Exit Select
