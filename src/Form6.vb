@@ -7,7 +7,7 @@ Public Class Form6
 
     Friend WithEvents SendButton As New Button
     Friend Label1 As New Label
-    Protected FlagBoxes As New List(Of CheckBox)
+    Friend FlagBoxes As New List(Of CheckBox)
 
     Public Sub New()
         Text = "Simulate Fault"

@@ -151,7 +151,6 @@ Public Class NetworkSearchForm
         g.DrawLine(thick_pen, e.ClipRectangle.Width - 1, 0, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
         g.DrawLine(thick_pen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
         thick_pen.Dispose()
-        g.Dispose()
     End Sub
 
     Private Sub NetworkSearchForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

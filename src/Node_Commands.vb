@@ -1194,7 +1194,6 @@ ervr:
         g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
 
         myPen.Dispose()
-        g.Dispose()
         SIDTextBox_Paint()
 
     End Sub

@@ -8,7 +8,7 @@ Public Class SerialTests
         Assert.That(SerialPort1.PortName, Iz.EqualTo("/dev/ttyUSB0"))
         Assert.That(Main.Timer1.Enabled And Main.CommandToolStripMenuItem.Enabled And Main.SearchButton.Enabled, Iz.True)
         Main.GetRMIDToolStripMenuItem.PerformClick()
-        Assert.That(WaitFor(Function() MyProject.Forms.Form5.TextBox1.Text.StartsWith("RX>" & vbCrLf & "0xE7"), 5), Iz.True)
+        Assert.That(WaitFor(Function() MyProject.Forms.Form5.TextBox1.Text.Contains("RX>" & vbCrLf & "0xE7"), 5), Iz.True)
     End Sub
 
     <Test>

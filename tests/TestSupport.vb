@@ -74,6 +74,30 @@ Public Module TestSupport
         End If
     End Sub
 
+    ' The monitor stand-in on the line, detected, with its network learnt in and its nodes heard.
+    Public Sub LearnInNetwork()
+        If Not Comms_Flag Then
+            CallPrivate(Main, "serialport_detect")
+        End If
+        Main.clear_nodes()
+        Main.LearnInButton.PerformClick()
+        WaitFor(Function() Number_Of_Nodes >= 8 AndAlso Main.Model(5) <> "" AndAlso Main.Model(51) <> "", 15)
+    End Sub
+
+    ' True once the messages window shows this line as sent.
+    Public Function Sent(ByVal text As String) As Boolean
+        Return MyProject.Forms.Form5.TextBox1.Text.Contains("TX>" & vbCrLf & text & vbCrLf)
+    End Function
+
+    Public Function DialogText() As String
+        Return MyProject.Forms.Form4.TextBox2.Text
+    End Function
+
+    ' Waits for the progress dialog to end (message_end), as the user waits for OK.
+    Public Function DialogEnds() As Boolean
+        Return WaitFor(Function() message_end, 10)
+    End Function
+
     ' Hands the bytes to the program's own reader, as the serial poll does.
     Public Sub Receive(ParamArray bytes() As Integer)
         Main.serial_receive(bytes.Select(Function(b) CByte(b)).ToArray())
@@ -90,6 +114,10 @@ Public Module TestSupport
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Return DirectCast(Member(target, name), MethodInfo).Invoke(If(TypeOf target Is Type, Nothing, target), args)
     End Function
+
+    Public Sub SetPrivate(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        DirectCast(Member(target, name), FieldInfo).SetValue(target, value)
+    End Sub
 
     Public Function GetPrivate(ByVal target As Object, ByVal name As String) As Object
         Dim found As MemberInfo = Member(target, name)
