@@ -24,6 +24,9 @@ Partial Public Class Form1
             HealthDisplayBox.Controls.Add(part)
         Next
         HomePageDisplayBox.Controls.Add(Transparentbox1)
+        ' The panels open over the home page.
+        InstallerDisplayBox.BringToFront()
+        HealthDisplayBox.BringToFront()
 
         ' One panel per node slot; every part of a panel answers the click and the hover.
         For i As Integer = 0 To PctArray.Length - 1
