@@ -95,6 +95,9 @@ Partial Public Class Form1
                         check_node(node_sid, slot)
                     End If
                 Next
+                ' The monitor has answered itself: its panel waits for no contact.
+                check_node(monitor_id, slot)
+                PctArray(slot).Controls(9).Visible = False
             Case &HD0
                 check_node(sid, slot)
                 Node_Timer(slot) = 0

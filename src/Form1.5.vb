@@ -116,9 +116,9 @@ Partial Public Class Form1
             ' When the tooltip would run past the right edge of the form, it is pinned 50 pixels
             ' inside that edge instead of following the mouse.
             If MousePosition.X - Me.Location.X > Me.Width - ToolTipBox.Width Then
-                ToolTipBox.Location = New Point(Me.Width - ToolTipBox.Width - 50, MousePosition.Y - Me.Location.Y - 10)
+                ToolTipBox.Location = New Point(Me.Width - ToolTipBox.Width - 50, MousePosition.Y - Me.Location.Y + 10)
             Else
-                ToolTipBox.Location = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y - 10)
+                ToolTipBox.Location = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y + 10)
             End If
 
         End If
