@@ -303,7 +303,7 @@ Partial Public Class Form1
 
             Str = GetResourceString.GetTranslatedString("RemoveMissingNodes") & "?" & vbCrLf & "("
             For i = 0 To 63
-                If ((Missing_Map >> i) And 1) = 1 Then
+                If ((Missing_Map >> i) And 1UL) = 1 Then
                     Str = Str & CStr(i) & ","
                     lastSID = i
                 End If
@@ -565,7 +565,7 @@ Partial Public Class Form1
         NumOfnodesMissing = 0
         For i = 0 To Number_Of_Nodes - 1
             Node_mask = Missing_Map >> Node(i)
-            If (Node_mask And 1) = 1 Then
+            If (Node_mask And 1UL) = 1 Then
                 PctArray(i).Controls(9).Text = "Missing"
                 PctArray(i).Controls(9).ForeColor = Color.Red
                 PctArray(i).Controls(9).Visible = True

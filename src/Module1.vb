@@ -486,7 +486,7 @@ Module Module1
                         ' listed followed by a comma. Example: only bits 3 and 7 set gives "(3,7,"
                         ' which becomes "(3,7)" below.
                         For j = 0 To 63
-                            If ((Form1.Confirmation_Map >> j) And 1) Then
+                            If ((Form1.Confirmation_Map >> j) And 1UL) Then
                                 i = i + 1
                                 ' Only the 25th listed node closes the bracket and starts a new
                                 ' line. Nodes after it continue on that second line with no
@@ -638,7 +638,7 @@ Module Module1
                 i = 0
                 str = vbCrLf & "("
                 For j = 0 To 63
-                    If ((Form1.Remote_Map >> j) And 1) Then
+                    If ((Form1.Remote_Map >> j) And 1UL) Then
                         i = i + 1
                         If i = 25 Then
                             str &= j & ")" & vbCrLf & "("
@@ -677,7 +677,7 @@ Module Module1
                     i = 0
                     str = vbCrLf & "("
                     For j = 0 To 63
-                        If ((Form1.Missing_Map >> j) And 1) Then
+                        If ((Form1.Missing_Map >> j) And 1UL) Then
                             i = i + 1
                             If i = 25 Then
                                 str &= j & ")" & vbCrLf & "("

@@ -127,10 +127,10 @@ Public Class ReceiveTests
     Public Sub ARemoteSidMapIsShownAndKeptForTheNode()
         MyProject.Forms.Node_Commands.index = 3
         Ask(&HE4, 3)
-        Receive(&HE4, 3, &H1A, 0, 0, 0, 0, 0, 0, &H40)
-        Assert.That(Main.Remote_Map, Iz.EqualTo(&H400000000000001AUL))
+        Receive(&HE4, 3, &H1A, 0, 0, 0, 0, 0, 0, &H80)
+        Assert.That(Main.Remote_Map, Iz.EqualTo(&H800000000000001AUL))
         Assert.That(message_success, Iz.True)
-        Assert.That(Main.NodeMap(3), Does.EndWith("Total Of 4 nodes" & vbCrLf & vbCrLf & "(1,3,4,62)"))
+        Assert.That(Main.NodeMap(3), Does.EndWith("Total Of 4 nodes" & vbCrLf & vbCrLf & "(1,3,4,63)"))
     End Sub
 
     <Test>
