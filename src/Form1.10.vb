@@ -250,6 +250,7 @@ Partial Public Class Form1
     ' Every second: heard nodes age, and one silent past node_timeout shows "Missing"; the event
     ' counters run down and clear their text.
     Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer2.Tick
+        Dim counters()() As Integer = Event_Counters()
         For i As Integer = 0 To Number_Of_Nodes - 1
             If Node_Timer(i) <> -1 Then
                 Node_Timer(i) += 1
@@ -260,10 +261,10 @@ Partial Public Class Form1
                 End If
             End If
             For k As Integer = 0 To Event_Texts.Length - 1
-                If Event_Counters()(k)(i) > 0 Then
-                    Event_Counters()(k)(i) -= 1
-                    If Event_Counters()(k)(i) = 0 Then
-                        Event_Counters()(k)(i) = -1
+                If counters(k)(i) > 0 Then
+                    counters(k)(i) -= 1
+                    If counters(k)(i) = 0 Then
+                        counters(k)(i) = -1
                         If PctArray(i).Controls(9).Text = Event_Texts(k) Then
                             PctArray(i).Controls(9).Text = ""
                             PctArray(i).Controls(9).Visible = False
