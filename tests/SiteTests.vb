@@ -44,7 +44,8 @@ Public Class SiteTests
         Main.NetSite.Name = ""
         Main.Installer.Name = ""
         Main.NodeLocation(5) = ""
-        Main.OpenNetworkFile(network_directory & "\\Mill House.spr")
+        ' The full path, as File > Open's dialog hands it back.
+        Main.OpenNetworkFile(Path.GetFullPath(network_directory & "\\Mill House.spr"))
         Assert.That(Main.NetSite.Name, Iz.EqualTo("Mill House"))
         Assert.That(Main.Installer.Name, Iz.EqualTo("Ann Fitter"))
         Assert.That(Main.Mesh_Map, Iz.EqualTo(&H24UL))

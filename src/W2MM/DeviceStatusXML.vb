@@ -176,7 +176,11 @@ Public Class DeviceStatusXML
         ' With no resolver, DTDs and external entity references in the file are not fetched while
         ' loading.
         document.XmlResolver = Nothing
-        document.Load(file_path)
+        ' Read from a stream of the named file: Load(String) takes a URL, and Mono turns the
+        ' backslashes of a full Windows path into slashes.
+        Using stream As New FileStream(file_path, FileMode.Open, FileAccess.Read)
+            document.Load(stream)
+        End Using
 
         Dim network_detail_node As XmlNode = document.SelectSingleNode("Network_Details/Site_Details")
 
