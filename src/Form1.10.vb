@@ -110,10 +110,13 @@ Partial Public Class Form1
                     PctArray(slot).Controls(9).Text = ""
                     PctArray(slot).Controls(9).Visible = False
                 End If
+                ' The priority model shows on the panel only: Model(sid) waits for the ID answer
+                ' (0xDA), which the health check asks for while Model(sid) is empty.
                 If Model(sid) = "" And sid <> monitor_id Then
-                    get_priority_model(f(3), Model(sid))
-                    PctArray(slot).Controls(1).Text = Model(sid)
-                    get_node_logo(slot, Model(sid))
+                    Dim priority_model As String = ""
+                    get_priority_model(f(3), priority_model)
+                    PctArray(slot).Controls(1).Text = priority_model
+                    get_node_logo(slot, priority_model)
                 End If
                 Chirp_Count += 1
             Case &HA0

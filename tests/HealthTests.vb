@@ -11,9 +11,6 @@ Public Class HealthTests
         LearnInNetwork()
         SetPrivate(Main, "MessageResponseWaitingTime", 1)
         Try
-            For Each sid As Integer In {5, 9, 17, 26, 38, 51}
-                CallPrivate(Main, "RequestID", sid)
-            Next
             SetPrivate(Main, "NetworkHealthCheckBusy", False)
             Main.HealthButton.PerformClick()
         Finally

@@ -31,9 +31,10 @@ Public Class ReceiveTests
         Assert.That(Main.Label2.Text, Iz.EqualTo("Mesh ID: 7"))
         Assert.That(Main.Node.Take(3), Iz.EqualTo({1, 3, 9}))
         Assert.That(Panel(1).Controls(1).Text, Iz.EqualTo("Monitor"))
-        ' Node 3 speaks with RSSI 95 (three bars of 30) as priority 130, a WHT-630.
+        ' Node 3 speaks with RSSI 95 (three bars of 30) as priority 130, a WHT-630 on its panel;
+        ' its model waits for its ID.
         Receive(&HD0, 3, 95, 130)
-        Assert.That(Main.Model(3), Iz.EqualTo("WHT-630"))
+        Assert.That(Main.Model(3), Iz.Empty)
         Assert.That(Panel(3).Controls(1).Text, Iz.EqualTo("WHT-630"))
         Assert.That(Panel(3).BackgroundImage, Iz.SameAs(Main.WHT630_bmp))
         Assert.That(Enumerable.Range(3, 6).Count(Function(j) Panel(3).Controls(j).BackColor = Color.Green), Iz.EqualTo(3))

@@ -81,7 +81,7 @@ Public Module TestSupport
         End If
         Main.clear_nodes()
         Main.LearnInButton.PerformClick()
-        WaitFor(Function() Number_Of_Nodes >= 8 AndAlso Main.Model(5) <> "" AndAlso Main.Model(51) <> "", 15)
+        WaitFor(Function() Number_Of_Nodes >= 8 AndAlso Panel(5).Controls(1).Text <> "" AndAlso Panel(51).Controls(1).Text <> "", 15)
     End Sub
 
     ' True once the messages window shows this line as sent.
