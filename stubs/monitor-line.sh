@@ -11,12 +11,13 @@
 #     -d, --device PATH     the program's side of the line (env MONITOR_DEVICE, default /dev/ttyUSB0)
 #     -l, --log FILE        the stand-in's frame log (env MONITOR_LOG, default: this script's stderr)
 #
-# With a command: runs it with LD_PRELOAD set to the library, then stops the line and exits
-# with the command's exit code, e.g.
+# With a command: runs it with LD_PRELOAD set to the library and viewers/ (the stand-ins for the
+# Windows viewers) first on PATH, then stops the line and exits with the command's exit code, e.g.
 #   stubs/monitor-line.sh -- xvfb-run -a mono src/bin/Debug/net48/MeshMonitorUtility.exe
 # Without one: keeps the line up until interrupted (Ctrl-C). Start the program by hand from
 # another shell with the library preloaded:
 #   export LD_PRELOAD=<stubs>/build/ptyioctl.so     (the path is printed when the line is up)
+#   export PATH=<stubs>/viewers:$PATH
 #   mono src/bin/Debug/net48/MeshMonitorUtility.exe
 set -u
 
@@ -113,6 +114,8 @@ for _ in $(seq 200); do
 done
 
 export LD_PRELOAD="$LIB${LD_PRELOAD:+:$LD_PRELOAD}"
+# the stand-ins for the Windows viewers the program opens its files with (viewers/)
+export PATH="$STUBS/viewers:$PATH"
 if [ $# -gt 0 ]; then
     "$@"
     exit $?
