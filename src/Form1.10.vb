@@ -110,13 +110,14 @@ Partial Public Class Form1
                     PctArray(slot).Controls(9).Text = ""
                     PctArray(slot).Controls(9).Visible = False
                 End If
-                ' The priority model shows on the panel only: Model(sid) waits for the ID answer
-                ' (0xDA), which the health check asks for while Model(sid) is empty.
-                If Model(sid) = "" And sid <> monitor_id Then
-                    Dim priority_model As String = ""
-                    get_priority_model(f(3), priority_model)
-                    PctArray(slot).Controls(1).Text = priority_model
-                    get_node_logo(slot, priority_model)
+                ' A panel with no model yet shows Model(sid) where it is known (a saved site), else
+                ' the priority model on the panel only: Model(sid) waits for the ID answer (0xDA),
+                ' which the health check asks for while Model(sid) is empty.
+                If PctArray(slot).Controls(1).Text = "" And sid <> monitor_id Then
+                    Dim panel_model As String = Model(sid)
+                    If panel_model = "" Then get_priority_model(f(3), panel_model)
+                    PctArray(slot).Controls(1).Text = panel_model
+                    get_node_logo(slot, panel_model)
                 End If
                 Chirp_Count += 1
             Case &HA0

@@ -52,6 +52,10 @@ Public Class SiteTests
         Assert.That({Main.Device_ID(5, 0), Main.Device_ID(5, 2), Main.Mod_ID(5, 0)}, Iz.EqualTo({&H2C, &HA, &HED}))
         Assert.That(Main.Model(5) & "/" & Main.NodeLocation(5) & "/" & Main.NodeComments(5), Iz.EqualTo("WST-632/Hall/by the door"))
         Assert.That(Panel(5).Visible, Iz.True)
+        ' A chirp puts the saved model on the panel, not the priority model (129, WST-630).
+        Receive(&HD0, 5, 40, 129)
+        Assert.That(Panel(5).Controls(1).Text, Iz.EqualTo("WST-632"))
+        Assert.That(Panel(5).BackgroundImage, Iz.Not.Null)
         Assert.That(MyProject.Forms.Node_Commands.RemoveButton.Enabled, Iz.False)
     End Sub
 
