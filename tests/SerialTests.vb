@@ -3,7 +3,7 @@ Public Class SerialTests
 
     <Test>
     Public Sub DetectFindsTheMonitorAndTurnsTheCommandsOn()
-        CallPrivate(Main, "serialport_detect")
+        Connect(Sub() CallPrivate(Main, "serialport_detect"))
         Assert.That(Comms_Flag, Iz.True)
         Assert.That(SerialPort1.PortName, Iz.EqualTo("/dev/ttyUSB0"))
         Assert.That(Main.Timer1.Enabled And Main.CommandToolStripMenuItem.Enabled And Main.SearchButton.Enabled, Iz.True)
@@ -24,7 +24,7 @@ Public Class SerialTests
         Dim setup As Form2 = MyProject.Forms.Form2
         Assert.That(setup.ComboBox1.Items, Has.Member("/dev/ttyUSB0"))
         setup.ComboBox1.SelectedItem = "/dev/ttyUSB0"
-        setup.Button1.PerformClick()
+        Connect(AddressOf setup.Button1.PerformClick)
         Assert.That(setup.Label1.Text, Iz.EqualTo("Mesh Monitor connected on /dev/ttyUSB0"))
         Assert.That(Comms_Flag, Iz.True)
         setup.Close()

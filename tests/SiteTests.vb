@@ -19,7 +19,7 @@ Public Class SiteTests
     <Test>
     Public Sub SaveWritesTheSiteAndOpenBringsItBack()
         If Not Comms_Flag Then
-            CallPrivate(Main, "serialport_detect")
+            Connect(Sub() CallPrivate(Main, "serialport_detect"))
         End If
         Main.clear_nodes()
         Receive(&HD5, 2, 42, 23, 195, &H24, 0, 0, 0, 0, 0, 0, 0)

@@ -74,10 +74,18 @@ Public Module TestSupport
         End If
     End Sub
 
+    ' Connects as the user does, and once more if that fails: a chirp round already on its way when
+    ' the program empties the line lengthens the monitor's 7-byte answer, and the program takes that
+    ' for no monitor, as it would on a real line.
+    Public Sub Connect(ByVal attempt As Action)
+        attempt()
+        If Not Comms_Flag Then attempt()
+    End Sub
+
     ' The monitor stand-in on the line, detected, with its network learnt in and its nodes heard.
     Public Sub LearnInNetwork()
         If Not Comms_Flag Then
-            CallPrivate(Main, "serialport_detect")
+            Connect(Sub() CallPrivate(Main, "serialport_detect"))
         End If
         Main.clear_nodes()
         Main.LearnInButton.PerformClick()
