@@ -430,13 +430,13 @@ Partial Public Class Form1
                     byte_array(2 + 4 - 4) = CByte((Node(i - 1)))   ' Node
                     byte_array(3 + 4 - 4) = &H40   ' @
                     SerialPort1.Write(byte_array, 0, 4)
-                    Dim T1 As DateTime = TimeOfDay
+                    Dim T1 As DateTime = Now
                     Dim T2 As DateTime
                     Dim difference As TimeSpan
                     ' The wait blocks the UI thread for about one second so the ring command goes
                     ' out before the ">N" command.
                     Do
-                        T2 = TimeOfDay
+                        T2 = Now
                         difference = T2 - T1
                     Loop While difference.Seconds < 1
                     Exit For
@@ -509,9 +509,9 @@ Partial Public Class Form1
             For i = 0 To Module1.Number_Of_Nodes - 1
                 If (Not Node(i) = -1) And (Not Node(i) = monitor_id) Then
                     NetworkRMStatus.NetworkRMStatusLabel.Text = "Checking node " + Node(i).ToString + "....."
-                    NetworkRMStatus.DataGridRMFirmware.Rows.Add()
-                    NetworkRMStatus.DataGridRMFirmware.Rows.Item(i).Selected = True
-                    NetworkRMStatus.DataGridRMFirmware.Item(0, i).Value = CInt(Node(i))
+                    Dim row As Integer = NetworkRMStatus.DataGridRMFirmware.Rows.Add()
+                    NetworkRMStatus.DataGridRMFirmware.Rows.Item(row).Selected = True
+                    NetworkRMStatus.DataGridRMFirmware.Item(0, row).Value = CInt(Node(i))
                     fail_id = Node(i)
 
                     ' The fault fields are reset first, so values from an earlier report cannot be
@@ -527,16 +527,16 @@ Partial Public Class Form1
                     ' Firmware is shown only when the response flag is -1. Other values leave the
                     ' row with just the node ID.
                     If (RequestRemoteStatusResponse = -1) Then
-                        NetworkRMStatus.DataGridRMFirmware.Item(1, i).Value = CStr(NodeLocation(Node(i)))
-                        NetworkRMStatus.DataGridRMFirmware.Item(2, i).Value = "0x" + Hex(FW_REV(Node(i)))
+                        NetworkRMStatus.DataGridRMFirmware.Item(1, row).Value = CStr(NodeLocation(Node(i)))
+                        NetworkRMStatus.DataGridRMFirmware.Item(2, row).Value = "0x" + Hex(FW_REV(Node(i)))
                         ' A revision up to 239 (0xEF) passes, except 207 (0xCF). For example, 0x20
                         ' is OK, while 0xCF and 0xF0 both need replacing.
                         If ((FW_REV(Node(i)) <= 239) And (Not FW_REV(Node(i)) = 207)) Then
-                            NetworkRMStatus.DataGridRMFirmware.Item(3, i).Style.ForeColor = Color.Green
-                            NetworkRMStatus.DataGridRMFirmware.Item(3, i).Value = "OK"
+                            NetworkRMStatus.DataGridRMFirmware.Item(3, row).Style.ForeColor = Color.Green
+                            NetworkRMStatus.DataGridRMFirmware.Item(3, row).Value = "OK"
                         Else
-                            NetworkRMStatus.DataGridRMFirmware.Item(3, i).Style.ForeColor = Color.Red
-                            NetworkRMStatus.DataGridRMFirmware.Item(3, i).Value = "Replace unit"
+                            NetworkRMStatus.DataGridRMFirmware.Item(3, row).Style.ForeColor = Color.Red
+                            NetworkRMStatus.DataGridRMFirmware.Item(3, row).Value = "Replace unit"
                             NetworkRMStatus.ReplaceUnitNeeded = True
                         End If
                     End If

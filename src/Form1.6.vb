@@ -303,7 +303,7 @@ Partial Public Class Form1
             ' The text is read as hex, so "1A" becomes &H1A; anything above FF throws in CByte.
             Dim Get_Data() As Byte = {CByte(Val("&H" + ToolStripTextBox1.Text)), &H7E}
             Form5.TextBox1.Text = "TX>" + ToolStripTextBox1.Text + vbCrLf + NormalMessageBarrier + vbCrLf + Form5.TextBox1.Text
-            SerialPort1.Write(Get_Data, 0, 1)
+            SerialPort1.Write(Get_Data, 0, 2)
             Me.CommandToolStripMenuItem.HideDropDown()
             CAL_TEST = True
         Catch ex As Exception

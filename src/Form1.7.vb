@@ -481,14 +481,16 @@ Partial Public Class Form1
         Dim myGraphics As Graphics = e.Graphics
         Dim myPen As Pen
         myPen = New Pen(System.Drawing.Color.Orange, 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
 
         ' Draws the group border by hand and leaves the top edge open between x=6 and x=180 at
         ' y=12.
-        myGraphics.DrawLine(myPen, 0, 12, 0, e.ClipRectangle.Height - 1)
+        myGraphics.DrawLine(myPen, 0, 12, 0, box.Height - 1)
         myGraphics.DrawLine(myPen, 0, 12, 6, 12)
-        myGraphics.DrawLine(myPen, 180, 12, e.ClipRectangle.Width - 1, 12)
-        myGraphics.DrawLine(myPen, e.ClipRectangle.Width - 1, 12, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
-        myGraphics.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        myGraphics.DrawLine(myPen, 180, 12, box.Width - 1, 12)
+        myGraphics.DrawLine(myPen, box.Width - 1, 12, box.Width - 1, box.Height - 1)
+        myGraphics.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
     Private Sub SitegroupBox_Paint(sender As Object, e As PaintEventArgs)
@@ -496,13 +498,15 @@ Partial Public Class Form1
         Dim myGraphics As Graphics = e.Graphics
         Dim myPen As Pen
         myPen = New Pen(System.Drawing.Color.Orange, 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
 
-        myGraphics.DrawLine(myPen, 0, 12, 0, e.ClipRectangle.Height - 1)
+        myGraphics.DrawLine(myPen, 0, 12, 0, box.Height - 1)
         myGraphics.DrawLine(myPen, 0, 12, 6, 12)
         ' Same border as the installer group, but the top edge is open only up to x=135.
-        myGraphics.DrawLine(myPen, 135, 12, e.ClipRectangle.Width - 1, 12)
-        myGraphics.DrawLine(myPen, e.ClipRectangle.Width - 1, 12, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
-        myGraphics.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        myGraphics.DrawLine(myPen, 135, 12, box.Width - 1, 12)
+        myGraphics.DrawLine(myPen, box.Width - 1, 12, box.Width - 1, box.Height - 1)
+        myGraphics.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
 

@@ -208,8 +208,8 @@ Partial Public Class Form1
         Try
             If Success = False Then
 
-                For i_Loop1 = 0 To 9
-                    For i_Loop2 = 0 To 9
+                For i_Loop1 = 9 To 0 Step -1
+                    For i_Loop2 = 9 To 0 Step -1
                         DownloadFile = LinkAddress + "Mesh-Monitor-Diagnostics-Setup-" + "1" + "-" + CStr(i_Loop1) + "-" + CStr(i_Loop2) + "-0" + ".zip"
                         new_ver = "1." + CStr(i_Loop1) + "." + CStr(i_Loop2) + "." + "0"
                         Application.DoEvents()

@@ -37,12 +37,12 @@ Public Class NetworkSearchForm
             NetworkJoinButton.Enabled = False
             NetworkDetectButton.Enabled = False
 
-            Dim start_time As DateTime = TimeOfDay
+            Dim start_time As DateTime = Now
 
             ' Waits about 4 seconds for the join, pumping messages so the UI and timers keep
             ' running.
             Do
-                Dim stop_time As DateTime = TimeOfDay
+                Dim stop_time As DateTime = Now
                 Dim diff As TimeSpan = stop_time - start_time
                 useless = diff.Seconds
                 Application.DoEvents()
@@ -54,11 +54,11 @@ Public Class NetworkSearchForm
             Do Until Form4.Button1.Enabled
                 Application.DoEvents()
             Loop
-            start_time = TimeOfDay
+            start_time = Now
 
             ' useless is an Integer, so this pause actually lasts 3 whole seconds, not 2.5.
             Do
-                Dim stop_time As DateTime = TimeOfDay
+                Dim stop_time As DateTime = Now
                 Dim diff As TimeSpan = stop_time - start_time
                 useless = diff.Seconds
                 Application.DoEvents()
@@ -144,12 +144,11 @@ Public Class NetworkSearchForm
     Private Sub NetworkSearchGroupBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim g As Graphics = e.Graphics
         Dim thick_pen As New Pen(Color.Orange, 1)
-        ' The border is drawn from the clip rectangle, so it only lines up with the box edges when
-        ' the whole box is repainted.
-        g.DrawLine(thick_pen, 0, 0, 0, e.ClipRectangle.Height - 1)
-        g.DrawLine(thick_pen, 0, 0, e.ClipRectangle.Width - 1, 0)
-        g.DrawLine(thick_pen, e.ClipRectangle.Width - 1, 0, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
-        g.DrawLine(thick_pen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(thick_pen, 0, 0, 0, box.Height - 1)
+        g.DrawLine(thick_pen, 0, 0, box.Width - 1, 0)
+        g.DrawLine(thick_pen, box.Width - 1, 0, box.Width - 1, box.Height - 1)
+        g.DrawLine(thick_pen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
         thick_pen.Dispose()
     End Sub
 

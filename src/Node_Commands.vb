@@ -691,12 +691,12 @@ ervr:
         Dim Time1 As New DateTime
         Dim time2 As New DateTime
         Dim timespan As TimeSpan
-        Time1 = TimeOfDay
+        Time1 = Now
         ' TimeSpan.Seconds is the seconds part (0 to 59), not TotalSeconds; that only works
         ' because the wait stays under a minute. This loop does not call DoEvents, so the window
         ' stays unresponsive for about three seconds.
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
 
@@ -745,9 +745,9 @@ ervr:
         Dim Time1 As New DateTime
         Dim time2 As New DateTime
         Dim timespan As TimeSpan
-        Time1 = TimeOfDay
+        Time1 = Now
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
         '**************************************************************************
@@ -793,9 +793,9 @@ ervr:
         Dim Time1 As New DateTime
         Dim time2 As New DateTime
         Dim timespan As TimeSpan
-        Time1 = TimeOfDay
+        Time1 = Now
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
         '**************************************************************************
@@ -840,9 +840,9 @@ ervr:
         Dim Time1 As New DateTime
         Dim time2 As New DateTime
         Dim timespan As TimeSpan
-        Time1 = TimeOfDay
+        Time1 = Now
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
         '**************************************************************************
@@ -891,12 +891,12 @@ ervr:
         Dim Time1 As New DateTime
         Dim time2 As New DateTime
         Dim timespan As TimeSpan
-        Time1 = TimeOfDay
+        Time1 = Now
         Dim second As Integer
         ' DoEvents keeps the window live during the wait, so Timer1 refreshes and button clicks
         ' can run inside this loop. Form7.Label1 counts down 3, 2, 1, 0.
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
             second = timespan.Seconds
             Form7.Label1.Text = 3 - second
@@ -1017,11 +1017,11 @@ ervr:
         arr(2) = index
         arr(3) = &H40
         SerialPort1.Write(arr, 0, 4)
-        Dim Time1 As DateTime = TimeOfDay
+        Dim Time1 As DateTime = Now
         Dim time2 As DateTime
         Dim timespan As TimeSpan
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
 
@@ -1060,11 +1060,11 @@ ervr:
         arr(2) = index
         arr(3) = &H40
         SerialPort1.Write(arr, 0, 4)
-        Dim Time1 As DateTime = TimeOfDay
+        Dim Time1 As DateTime = Now
         Dim time2 As DateTime
         Dim timespan As TimeSpan
         Do
-            time2 = TimeOfDay
+            time2 = Now
             timespan = time2 - Time1
         Loop Until timespan.Seconds >= 3
 
@@ -1099,16 +1099,16 @@ ervr:
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
         ' The top line leaves a gap from x 6 to x 105 for the caption. Each box uses its own gap
         ' end (106, 97, 145, 110) to suit its caption width.
-        g.DrawLine(myPen, 0, 7, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 0, 7, 0, box.Height - 1)
         g.DrawLine(myPen, 0, 7, 6, 7)
-        g.DrawLine(myPen, 105, 7, e.ClipRectangle.Width - 1, 7)
-        ' Edges are placed from e.ClipRectangle, so they sit on the box border only when the whole
-        ' box is repainted. Node_Commands_Move forces that with Refresh.
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 7, e.ClipRectangle.Width - 1, _
-            e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 105, 7, box.Width - 1, 7)
+        g.DrawLine(myPen, box.Width - 1, 7, box.Width - 1, _
+            box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
 
@@ -1116,36 +1116,42 @@ ervr:
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 7, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 7, 0, box.Height - 1)
         g.DrawLine(myPen, 0, 7, 6, 7)
-        g.DrawLine(myPen, 106, 7, e.ClipRectangle.Width - 1, 7)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 7, e.ClipRectangle.Width - 1, _
-            e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 106, 7, box.Width - 1, 7)
+        g.DrawLine(myPen, box.Width - 1, 7, box.Width - 1, _
+            box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
     Private Sub FaultgroupBox_Paint(sender As Object, e As PaintEventArgs)
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 7, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 7, 0, box.Height - 1)
         g.DrawLine(myPen, 0, 7, 6, 7)
-        g.DrawLine(myPen, 97, 7, e.ClipRectangle.Width - 1, 7)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 7, e.ClipRectangle.Width - 1, _
-            e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 97, 7, box.Width - 1, 7)
+        g.DrawLine(myPen, box.Width - 1, 7, box.Width - 1, _
+            box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
     Private Sub FaultEventsgroupBox_Paint(sender As Object, e As PaintEventArgs)
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 7, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 7, 0, box.Height - 1)
         g.DrawLine(myPen, 0, 7, 6, 7)
-        g.DrawLine(myPen, 145, 7, e.ClipRectangle.Width - 1, 7)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 7, e.ClipRectangle.Width - 1, _
-            e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 145, 7, box.Width - 1, 7)
+        g.DrawLine(myPen, box.Width - 1, 7, box.Width - 1, _
+            box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
 
@@ -1153,12 +1159,14 @@ ervr:
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 7, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 7, 0, box.Height - 1)
         g.DrawLine(myPen, 0, 7, 6, 7)
-        g.DrawLine(myPen, 110, 7, e.ClipRectangle.Width - 1, 7)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 7, e.ClipRectangle.Width - 1, _
-            e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        g.DrawLine(myPen, 110, 7, box.Width - 1, 7)
+        g.DrawLine(myPen, box.Width - 1, 7, box.Width - 1, _
+            box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
     '************************************************************
@@ -1168,10 +1176,12 @@ ervr:
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 0, 0, e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, 0, 0, e.ClipRectangle.Width - 1, 0)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 0, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 0, 0, box.Height - 1)
+        g.DrawLine(myPen, 0, 0, box.Width - 1, 0)
+        g.DrawLine(myPen, box.Width - 1, 0, box.Width - 1, box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
 
     End Sub
     Private Sub SIDTextBox_Paint()
@@ -1188,10 +1198,11 @@ ervr:
 
         Dim g As Graphics = e.Graphics
         Dim myPen As New Pen(Color.Orange, 1)
-        g.DrawLine(myPen, 0, 0, 0, e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, 0, 0, e.ClipRectangle.Width - 1, 0)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, 0, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1)
-        g.DrawLine(myPen, e.ClipRectangle.Width - 1, e.ClipRectangle.Height - 1, 0, e.ClipRectangle.Height - 1)
+        Dim box As Rectangle = CType(sender, Control).ClientRectangle
+        g.DrawLine(myPen, 0, 0, 0, box.Height - 1)
+        g.DrawLine(myPen, 0, 0, box.Width - 1, 0)
+        g.DrawLine(myPen, box.Width - 1, 0, box.Width - 1, box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
 
         myPen.Dispose()
         SIDTextBox_Paint()

@@ -15,16 +15,18 @@ Public Class Update
         Throw New NotSupportedException()
     End Function
     ''' <summary>
-    ''' Returns True in every case. Any exception, including the one from the pattern lookup, is
-    ''' shown in a message box and not passed on.
+    ''' Reads the download listing and writes each file name found in it. Returns True once the
+    ''' listing is read; any exception is shown in a message box and gives False.
     ''' </summary>
     Public Function Main() As Boolean
-        Dim url As String = "http://ralviren.de.com/w2-mm/"
+        Dim url As String = "http://ralviren.eu/Programmierer/downloads/"
         Dim req As HttpWebRequest = WebRequest.Create(url)
         Try
             Dim mineAll As MatchCollection
             Dim regex As New Regex(GetDirectoryListingRegexForUrl(url))
-            mineAll = regex.Matches("Battery-Tester-and-Alarm-Programmer-Setup-1.0.10.0.zip")
+            Using reader As New StreamReader(req.GetResponse().GetResponseStream())
+                mineAll = regex.Matches(reader.ReadToEnd())
+            End Using
             If mineAll.Count > 0 Then
                 For Each _match As Match In mineAll
                     If _match.Success Then
@@ -35,6 +37,7 @@ Public Class Update
             
         Catch ex As Exception
             MsgBox(ex)
+            Return (False)
         End Try
         Return (True)
     End Function
