@@ -22,7 +22,8 @@ Public Class SiteTests
             Connect(Sub() CallPrivate(Main, "serialport_detect"))
         End If
         Main.clear_nodes()
-        Receive(&HD5, 2, 42, 23, 195, &H24, 0, 0, 0, 0, 0, 0, 0)
+        ' SID 62 sets a map bit above 2^53, kept beside the low bits only as a whole 64-bit number.
+        Receive(&HD5, 2, 42, 23, 195, &H24, 0, 0, 0, 0, 0, 0, &H40)
         Receive(&HDA, 5, &H2C, &H1B, &HA, 129, &HED, &H8)
         Main.NodeLocation(5) = "Hall"
         Main.NodeComments(5) = "by the door"
@@ -48,7 +49,7 @@ Public Class SiteTests
         Main.OpenNetworkFile(Path.GetFullPath(network_directory & "\\Mill House.spr"))
         Assert.That(Main.NetSite.Name, Iz.EqualTo("Mill House"))
         Assert.That(Main.Installer.Name, Iz.EqualTo("Ann Fitter"))
-        Assert.That(Main.Mesh_Map, Iz.EqualTo(&H24UL))
+        Assert.That(Main.Mesh_Map, Iz.EqualTo(&H4000000000000024UL))
         Assert.That({Main.Device_ID(5, 0), Main.Device_ID(5, 2), Main.Mod_ID(5, 0)}, Iz.EqualTo({&H2C, &HA, &HED}))
         Assert.That(Main.Model(5) & "/" & Main.NodeLocation(5) & "/" & Main.NodeComments(5), Iz.EqualTo("WST-632/Hall/by the door"))
         Assert.That(Panel(5).Visible, Iz.True)
@@ -57,6 +58,19 @@ Public Class SiteTests
         Assert.That(Panel(5).Controls(1).Text, Iz.EqualTo("WST-632"))
         Assert.That(Panel(5).BackgroundImage, Iz.Not.Null)
         Assert.That(MyProject.Forms.Node_Commands.RemoveButton.Enabled, Iz.False)
+        ' The same file object saves again after it has loaded.
+        Dim site As New W2MM.DeviceStatusXML(Path.GetFullPath(network_directory & "\\Mill House.spr"))
+        site.Deserialise()
+        Assert.DoesNotThrow(AddressOf site.Serialise)
+    End Sub
+
+    <Test>
+    Public Sub AMergeWhoseCopyFileIsLockedGivesUpAndEnablesPrintHistory()
+        Main.PrintHistoryButton.Enabled = False
+        Using locked As New FileStream(networkhistory_directory & "\\networkhistorycopy.pdf", FileMode.Create, FileAccess.ReadWrite, FileShare.None)
+            Call New W2MM.PrintHandler().pdfmerge()
+        End Using
+        Assert.That(Main.PrintHistoryButton.Enabled, Iz.True)
     End Sub
 
     <Test>

@@ -21,6 +21,7 @@ Public Class DeviceStatusXML
     Public Sub Serialise()
         Dim culture_de As New CultureInfo("de")
         Dim culture_en As New CultureInfo("en")
+        document = New XmlDocument
 
         '
         ' Saves the Network_Details
@@ -272,9 +273,8 @@ Public Class DeviceStatusXML
 
         container = CType(network_details_node.SelectSingleNode("Network_Map"), XmlElement)
         If (container IsNot Nothing) Then
-            ' Val returns 0 for empty or non-numeric text and stops at the first character that is
-            ' not part of a number.
-            Form1.Mesh_Map = CULng(Val(container.InnerText))
+            ' TryParse reads all 64 bits and leaves 0 for empty or non-numeric text.
+            ULong.TryParse(container.InnerText, Form1.Mesh_Map)
         End If
 
         Dim node_details = document.SelectSingleNode("Network_Details/Node_Details")

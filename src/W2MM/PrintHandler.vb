@@ -77,6 +77,7 @@ Namespace W2MM
                 ' Finally covers the whole job.
                 document.Print()
             Catch e As Exception
+                MsgBox("Pdf file error: " + e.ToString)
             Finally
                 PrinterBusy = False
             End Try
@@ -311,23 +312,23 @@ Namespace W2MM
                         Catch ex As Exception
                             bSuccess = False
                         Finally
-                            reader.Dispose()
-                            reader2.Dispose()
+                            If reader IsNot Nothing Then reader.Dispose()
+                            If reader2 IsNot Nothing Then reader2.Dispose()
                         End Try
 
                     Catch ex As Exception
                         bSuccess = False
                     Finally
                         doc.Dispose()
-                        copy.Dispose()
+                        If copy IsNot Nothing Then copy.Dispose()
                     End Try
 
-                    FileCopy(templastnetworkhistoryfile, networkhistoryfile)
+                    If bSuccess Then FileCopy(templastnetworkhistoryfile, networkhistoryfile)
 
                 Catch ex As Exception
                     bSuccess = False
                 Finally
-                    stream.Dispose()
+                    If stream IsNot Nothing Then stream.Dispose()
                 End Try
 
                 If Not bSuccess Then
@@ -381,6 +382,7 @@ Namespace W2MM
 
             Loop Until bSuccess Or ts.Seconds >= 5
 
+            reader.Close()
             Return n
 
         End Function
@@ -704,11 +706,11 @@ Namespace W2MM
 
 
                     '4 Summary of current network check
-                    y = PrintNormalText("Visit Date: " + Format(Date.Now, "dd.MM.yyyy hh:mm:ss"), x, y)
+                    y = PrintNormalText("Visit Date: " + Format(Date.Now, "dd.MM.yyyy HH:mm:ss"), x, y)
                     y = PrintNormalText("Network Check Done: " + (Subsequent_visit_nodes_checked > 0).ToString, x, y)
                     y = PrintNormalText("Units Checked: " + Subsequent_visit_nodes_checked.ToString, x, y)
 
-                    txtPrintFile = "Visit Date: " + Format(Date.Now, "dd.MM.yyyy hh:mm:ss") + vbNewLine
+                    txtPrintFile = "Visit Date: " + Format(Date.Now, "dd.MM.yyyy HH:mm:ss") + vbNewLine
                     txtPrintFile += "Network Check Done: " + (Subsequent_visit_nodes_checked > 0).ToString + vbNewLine
                     txtPrintFile += "Units Checked: " + Subsequent_visit_nodes_checked.ToString + vbNewLine
 
@@ -1026,7 +1028,8 @@ Namespace W2MM
             ' not on the last wrapped piece.
             textSize = g.MeasureString(text, normaltextbold_font)
             y += (textSize.Height * 1.2)
-
+            normaltext_font.Dispose()
+            normaltextbold_font.Dispose()
 
             Return y
 
@@ -1130,6 +1133,7 @@ Namespace W2MM
             text_font.Dispose()
             header_font.Dispose()
             main_header_font.Dispose()
+            temp_header_font.Dispose()
             document.Dispose()
         End Sub
         Public Sub pdfsavetest()
