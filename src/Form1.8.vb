@@ -481,7 +481,7 @@ Partial Public Class Form1
 
             For Indx = 0 To Number_Of_Nodes - 1
                 MdlIndx = Array.IndexOf(CurrentNetworkNodes.Model, Model(Node(Indx)))
-                CurrentNetworkNodes.Count(MdlIndx) += 1
+                If MdlIndx >= 0 Then CurrentNetworkNodes.Count(MdlIndx) += 1
             Next
         Catch
 
