@@ -256,7 +256,7 @@ Partial Public Class Form1
 
             CmdDisplayString = "0x" & Hex(msg(0)) & " " & "0x0" & Hex(msg(1))
 
-            Node_Commands.update_map(1)
+            Node_Commands.update_map(NODEUPDATE.CHECKNODES)
             For i As Integer = 0 To 7
                 msg(i + 2) = Map(i)
                 If msg(i + 2) < 16 Then
@@ -337,7 +337,7 @@ Partial Public Class Form1
 
                 CmdDisplayString = "0x" & Hex(msg(0)) & " " & "0x0" & Hex(msg(1))
 
-                Node_Commands.update_map(2)
+                Node_Commands.update_map(NODEUPDATE.REMOVEMISSING)
 
                 For i = 0 To 7
                     msg(i + 2) = Map(i)
@@ -449,8 +449,8 @@ Partial Public Class Form1
         For i = 0 To Number_Of_Nodes - 1
 
             If FAULTS_0x71(Node(i)) <> -1 Then
-                S_FAULT = (Not ((FAULTS_0x71(Node(i)) And (4)) <> 0))
-                L_FAULT = ((FAULTS_0x71(Node(i)) And (64)) <> 0)
+                S_FAULT = (Not ((FAULTS_0x71(Node(i)) And SmokeFaults.OnBase) <> 0))
+                L_FAULT = ((FAULTS_0x71(Node(i)) And SmokeFaults.BuzzerFailed) <> 0)
             Else
                 S_FAULT = False
                 L_FAULT = False

@@ -76,10 +76,10 @@ Partial Public Class Form1
                     Else
                         If (RequestBuzzerDetailsResponse = -1) Then
                             If (FAULTS_0x71(Node(i)) <> -1) Then
-                                ' The unit is shown orange when bit &H40 of the reply is set or
-                                ' bit &H4 is clear. Orange takes priority over the red or green
+                                ' The unit is shown orange when BuzzerFailed is set in the reply or
+                                ' OnBase is clear. Orange takes priority over the red or green
                                 ' that the fault details would put on the same LED.
-                                If ((FAULTS_0x71(Node(i)) And &H40) <> 0) Or ((FAULTS_0x71(Node(i)) And &H4) = 0) Then
+                                If ((FAULTS_0x71(Node(i)) And SmokeFaults.BuzzerFailed) <> 0) Or ((FAULTS_0x71(Node(i)) And SmokeFaults.OnBase) = 0) Then
                                     StatusLED(i, 0).BackgroundImage = OrangeLED_bmp
                                     buzzerunitfault = True
                                     buzzererror = True

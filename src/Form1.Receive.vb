@@ -170,10 +170,10 @@ Partial Public Class Form1
                 FAULTS_0x71(sid) = f(2)
                 RequestBuzzerDetailsResponse = -1
                 If dialog_waits(f(0)) Then
-                    If (f(2) And &H4) = 0 Then
+                    If (f(2) And SmokeFaults.OnBase) = 0 Then
                         update_display_message_box(Message_Respone.DIAGNOSTIC, True)
                     Else
-                        update_display_message_box(Message_Respone.BUZZERCHECK, (f(2) And &H40) <> 0)
+                        update_display_message_box(Message_Respone.BUZZERCHECK, (f(2) And SmokeFaults.BuzzerFailed) <> 0)
                     End If
                 End If
             Case &HD7
@@ -195,14 +195,14 @@ Partial Public Class Form1
                 Alarm_Timeout_Counter(slot_of(sid)) = -1
                 node_event(sid, "Alarm Stop")
             Case &H71
-                Dim was_off_base As Boolean = FAULTS_0x71(sid) <> -1 And (FAULTS_0x71(sid) And &H4) = 0
+                Dim was_off_base As Boolean = FAULTS_0x71(sid) <> -1 And (FAULTS_0x71(sid) And SmokeFaults.OnBase) = 0
                 FAULTS_0x71(sid) = f(2)
-                If (f(2) And &H4) = 0 Then
+                If (f(2) And SmokeFaults.OnBase) = 0 Then
                     node_event(sid, "OffBase")
                 ElseIf was_off_base Then
                     node_event(sid, "OnBase")
                 End If
-                If (f(2) And &H40) <> 0 Then
+                If (f(2) And SmokeFaults.BuzzerFailed) <> 0 Then
                     node_event(sid, "Fault")
                 End If
             Case &H7A

@@ -447,17 +447,15 @@ Module Module1
         End Select
     End Sub
 
-    Public Sub update_display_message_box(ByRef reference As Integer, ByVal success As Boolean)
+    Public Sub update_display_message_box(ByRef reference As Message_Respone, ByVal success As Boolean)
         Dim i As Integer
         Dim allLinez() As String
         Dim str As String
         Dim j As Integer
         Dim translated As New ResourceHandler
-        ' reference takes the values of Message_Respone: 0 CONFIRM, 1 STATUS, 2 ID, 3 FAULTS, 4
-        ' BATTERY, 5 SIDMAP, 6 MISSING, 7 EEPROM, 8 DIAGNOSTIC and 9 BUZZERCHECK.
         Select Case reference
 
-            Case 0
+            Case Message_Respone.CONFIRM
 
                 If Current_Message = 215 Then
                     ' Lines splits on line breaks, and this loop re-appends every line but the
@@ -471,7 +469,7 @@ Module Module1
                         Form4.TextBox2.Text &= allLinez(i)
                     Next
                     Form4.TextBox2.Text &= vbCrLf
-                    ' Case 6 reads Missing_Map later, so the confirmation map is kept here.
+                    ' The MISSING case reads Missing_Map later, so the confirmation map is kept here.
                     Form1.Missing_Map = Form1.Confirmation_Map
                     ' Comparing the map to False tests it for zero, so any set bit takes the
                     ' listing branch.
@@ -529,7 +527,7 @@ Module Module1
                         message_end = True
                     End If
                 End If
-            Case 1
+            Case Message_Respone.STATUS
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -546,7 +544,7 @@ Module Module1
                     message_end = True
                 End If
 
-            Case 2
+            Case Message_Respone.ID
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -561,7 +559,7 @@ Module Module1
                     message_end = True
                 End If
 
-            Case 3
+            Case Message_Respone.FAULTS
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -577,7 +575,7 @@ Module Module1
 
                 End If
 
-            Case 7
+            Case Message_Respone.EEPROM
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -598,7 +596,7 @@ Module Module1
                     message_end = True
                 End If
 
-            Case 4
+            Case Message_Respone.BATTERY
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -613,7 +611,7 @@ Module Module1
                     message_end = True
                 End If
 
-            Case 5
+            Case Message_Respone.SIDMAP
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -660,7 +658,7 @@ Module Module1
                 ' breaks.
                 Form1.NodeMap(Node_Commands.index) = str
 
-            Case 6
+            Case Message_Respone.MISSING
 
                 allLinez = Form4.TextBox2.Lines
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
@@ -669,7 +667,7 @@ Module Module1
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 ' success is ignored here. The list comes from Missing_Map as last set, for
-                ' example by the 215 confirmation in case 0.
+                ' example by the 215 confirmation in the CONFIRM case.
                 If Form1.Missing_Map = False Then
                     Form4.TextBox2.Text &= translated.GetTranslatedString("ConfirmationNoMissingNodes")
                 Else
@@ -696,7 +694,7 @@ Module Module1
 
                 Form4.TextBox2.ForeColor = Color.Green
                 message_end = True
-            Case 9
+            Case Message_Respone.BUZZERCHECK
 
                 allLinez = Form4.TextBox2.Lines
 
@@ -717,7 +715,7 @@ Module Module1
                     message_end = True
 
                 End If
-            Case 8
+            Case Message_Respone.DIAGNOSTIC
 
                 allLinez = Form4.TextBox2.Lines
 

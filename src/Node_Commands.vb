@@ -351,9 +351,9 @@ ervr:
         arr(0) = &HD3
         arr(1) = &H4
         msg = "0x" & Hex(arr(0)) & " " & "0x0" & Hex(arr(1))
-        ' update_map(0) clears this node's bit in Mesh_Map and refills Form1.Map. The eight map
+        ' update_map(REMOVENODE) clears this node's bit in Mesh_Map and refills Form1.Map. The eight map
         ' bytes sent next come from that result.
-        update_map(0)
+        update_map(NODEUPDATE.REMOVENODE)
         For i As Integer = 0 To 7
             arr(i + 2) = Form1.Map(i)
             ' Pads single-digit bytes so every byte is logged with two hex digits, for example
@@ -380,7 +380,7 @@ ervr:
         Dim temp As UInt64
         Try
             Select Case update_type
-                Case 0 ' remove device from the list [this is done by anding the node to be deleted]
+                Case NODEUPDATE.REMOVENODE ' remove device from the list [this is done by anding the node to be deleted]
                     ' 2 ^ index is a Double converted to UInt64. It is exact for index 0 to 63.
                     ' For example, index 5 gives 32, and Not gives every bit except bit 5, so the
                     ' And clears only that node. Index 64 or more overflows the conversion, lands
@@ -388,10 +388,9 @@ ervr:
                     temp = (2 ^ index)
                     temp = Not (temp)
                     Form1.Mesh_Map = Form1.Mesh_Map And temp
-                Case 2 ' update missing map
-                    ' Case 2 clears every node whose bit is set in Missing_Map. Any update_type
-                    ' other than 0 or 2 leaves Mesh_Map as it is, but Form1.Map is still rebuilt
-                    ' below.
+                Case NODEUPDATE.REMOVEMISSING ' update missing map
+                    ' REMOVEMISSING clears every node whose bit is set in Missing_Map. Any other
+                    ' update_type leaves Mesh_Map as it is, but Form1.Map is still rebuilt below.
                     temp = Form1.Missing_Map
                     temp = Not (temp)
                     Form1.Mesh_Map = Form1.Mesh_Map And temp
@@ -573,9 +572,9 @@ ervr:
             StatusLED(counter).Visible = True
             status_message = status_message & "Buzzer Status:"
             If (Form1.FAULTS_0x71(index) <> -1) Then
-                ' Bit 64 (0x40) of FAULTS_0x71 set shows the buzzer LED orange. A value of -1
+                ' BuzzerFailed set in FAULTS_0x71 shows the buzzer LED orange. A value of -1
                 ' means no 0x71 data yet, so both extra LEDs stay clear.
-                If ((Form1.FAULTS_0x71(index) And 64) <> 0) Then
+                If ((Form1.FAULTS_0x71(index) And SmokeFaults.BuzzerFailed) <> 0) Then
                     StatusLED(counter).BackgroundImage = My.Forms.Form1.OrangeLED_bmp
                 Else
                     StatusLED(counter).BackgroundImage = My.Forms.Form1.GreenLED_bmp
@@ -590,10 +589,10 @@ ervr:
             status_message = status_message & Chr(13) & Chr(10) & "ON/OFF Base:"
 
             If (Form1.FAULTS_0x71(index) <> -1) Then
-                ' Bit 4 (0x04) clear shows the base LED orange. It also clears the buzzer LED
+                ' OnBase clear shows the base LED orange. It also clears the buzzer LED
                 ' drawn just before it (counter - 1), so a device off its base shows no buzzer
                 ' state.
-                If ((Form1.FAULTS_0x71(index) And 4) = 0) Then
+                If ((Form1.FAULTS_0x71(index) And SmokeFaults.OnBase) = 0) Then
                     StatusLED(counter).BackgroundImage = My.Forms.Form1.OrangeLED_bmp
                     'clear previews smoke fault if this smoke is removed from the base
                     StatusLED(counter - 1).BackgroundImage = My.Forms.Form1.ClearLED_bmp
@@ -974,7 +973,7 @@ ervr:
         Do
             timespan = Date.Now.Subtract(Time1)
             Application.DoEvents()
-        Loop Until timespan.Milliseconds >= &H64 '100ms
+        Loop Until timespan.Milliseconds >= 100
 
         Dim dev_id(3) As Byte
         dev_id(0) = Form1.Device_ID(target, 0)
@@ -1301,7 +1300,7 @@ ervr:
             str = "0x" & Hex(remove_arr(0)) & " " & "0x0" & Hex(remove_arr(1))
             ' Clears this node's bit in Form1.Mesh_Map before anything is written for the removal.
             ' If the write below throws, the node is already gone from the local map.
-            update_map(0)
+            update_map(NODEUPDATE.REMOVENODE)
 
             For i As Integer = 0 To 7
                 remove_arr(i + 2) = Form1.Map(i)

@@ -752,17 +752,17 @@ Namespace W2MM
 
                             fault2 = Form1.FAULTS_0x71(Form1.Node(i))
                             If fault2 <> -1 Then
-                                ' Off base is reported when bit 0x04 is clear. Faulty buzzer is
-                                ' reported when bit 0x40 is set. Whichever fault comes first
+                                ' Off base is reported when OnBase is clear. Faulty buzzer is
+                                ' reported when BuzzerFailed is set. Whichever fault comes first
                                 ' starts the "Unit:" prefix.
-                                If (fault2 And &H4) = 0 Then
+                                If (fault2 And SmokeFaults.OnBase) = 0 Then
                                     If foultMsg = "" Then
                                         foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- OffBase,"
                                     Else
                                         foultMsg += "Off Base,"
                                     End If
                                 End If
-                                If (fault2 And &H40) Then
+                                If (fault2 And SmokeFaults.BuzzerFailed) Then
                                     If foultMsg = "" Then
                                         foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Faulty Buzzer,"
                                     Else
