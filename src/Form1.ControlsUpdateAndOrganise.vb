@@ -208,10 +208,10 @@ Partial Public Class Form1
         Try
             If Success = False Then
 
-                For i_Loop1 = 9 To 0 Step -1
-                    For i_Loop2 = 9 To 0 Step -1
-                        DownloadFile = LinkAddress + "Mesh-Monitor-Diagnostics-Setup-" + "1" + "-" + CStr(i_Loop1) + "-" + CStr(i_Loop2) + "-0" + ".zip"
-                        new_ver = "1." + CStr(i_Loop1) + "." + CStr(i_Loop2) + "." + "0"
+                For minor = 9 To 0 Step -1
+                    For build = 9 To 0 Step -1
+                        DownloadFile = LinkAddress + "Mesh-Monitor-Diagnostics-Setup-" + "1" + "-" + CStr(minor) + "-" + CStr(build) + "-0" + ".zip"
+                        new_ver = "1." + CStr(minor) + "." + CStr(build) + "." + "0"
                         Application.DoEvents()
                         Try
                             myWebClient.DownloadFile(DownloadFile, "C:\TempDir\Mesh-Monitor-Diagnostics-Setup.zip")

@@ -536,8 +536,8 @@ Partial Public Class Form1
             Dim networkbackupfile As New Mesh_Monitor_Utility.W2MM.DeviceStatusXML(networkbackup_directory + "\\" + NetSite.Name + ".xml")
             networkbackupfile.Serialise()
 
-            Dim networkbackubfileforstocktake As New Mesh_Monitor_Utility.W2MM.DeviceStatusXML(networkbackup_directory + "\\" + filenamewithdatetime + ".xml")
-            networkbackubfileforstocktake.Serialise()
+            Dim networkbackupfileforstocktake As New Mesh_Monitor_Utility.W2MM.DeviceStatusXML(networkbackup_directory + "\\" + filenamewithdatetime + ".xml")
+            networkbackupfileforstocktake.Serialise()
 
             PrintHistoryButton.Enabled = False
 
@@ -612,45 +612,45 @@ Partial Public Class Form1
     End Sub
 
     Private Sub updatenetwork()
-        Dim temp As ULong
+        Dim remaining_map As ULong
 
-        Dim tempsid As Integer
-        Dim temp0 As Integer
-        Dim temp1 As Byte
+        Dim slot As Integer
+        Dim sid As Integer
+        Dim map_byte As Byte
 
         Dim mask As Byte
         Dim counter As Integer
         Dim counter2 As Integer
 
         ' Update the Mesh Map
-        temp = Mesh_Map
-        temp0 = 0
+        remaining_map = Mesh_Map
+        sid = 0
         ' The monitor is always taken to be SID 64 for a loaded network.
         monitor_id = 64
 
         ' Update the Map array
         For counter = 0 To 7
-            Map(counter) = CType(temp And &HFF&, Byte)
-            temp1 = Map(counter)
-            temp = CType(temp >> 8, ULong)
+            Map(counter) = CType(remaining_map And &HFF&, Byte)
+            map_byte = Map(counter)
+            remaining_map = CType(remaining_map >> 8, ULong)
             For counter2 = 1 To 8
 
-                If ((temp1 And &H1) <> 0) Then
+                If ((map_byte And &H1) <> 0) Then
 
-                    check_node(temp0, tempsid)
+                    check_node(sid, slot)
 
-                    Node_Timer(tempsid) = 200
+                    Node_Timer(slot) = 200
 
                     ' A node with no signal reading gets a default RSSI of 20 so it does not show
                     ' as zero.
-                    If (R_S_S_I(tempsid) <= 0) Then
-                        R_S_S_I(tempsid) = 20
+                    If (R_S_S_I(slot) <= 0) Then
+                        R_S_S_I(slot) = 20
                     End If
                 End If
-                ' Shifts to the next bit, while temp0 keeps counting across bytes so it runs from
+                ' Shifts to the next bit, while sid keeps counting across bytes so it runs from
                 ' 0 to 63.
-                temp1 = CType(temp1 \ 2, Byte)
-                temp0 += 1
+                map_byte = CType(map_byte \ 2, Byte)
+                sid += 1
             Next 'counter2
         Next 'counter
 
@@ -664,18 +664,18 @@ Partial Public Class Form1
         mask = &H1
         NewNetworkData(0) = &H3E
         NewNetworkData(1) = &H78
-        temp = Mesh_Map
+        remaining_map = Mesh_Map
 
 
         ' Finds the lowest clear bit in Mesh_Map. For example, &H7 gives 3. If all 64 bits are
         ' set, byte 2 keeps its previous value.
         For counter2 = 0 To 63
 
-            If (CByte(temp And mask) <> mask) Then
+            If (CByte(remaining_map And mask) <> mask) Then
                 NewNetworkData(2) = counter2
                 Exit For
             Else
-                temp >>= 1
+                remaining_map >>= 1
             End If
         Next
 

@@ -4,7 +4,7 @@ Partial Public Class Form1
     Private Sub Form1_InputLanguageChanged(sender As Object, e As InputLanguageChangedEventArgs) Handles Me.InputLanguageChanged
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles LearnInButton.Click
+    Private Sub LearnInButton_Click(sender As Object, e As EventArgs) Handles LearnInButton.Click
 
         Try
             Dim MyOutputArray(2) As Byte

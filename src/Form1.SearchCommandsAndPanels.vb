@@ -94,7 +94,7 @@ Partial Public Class Form1
     Private Sub NetworkBoxHandler(ByVal sender As Object, ByVal e As EventArgs)
         Dim index As Integer
         Dim bit As ULong = &H1
-        Dim sidBit As Integer
+        Dim boxIndex As Integer
 
 
         ' Tags hold positions in Network, so Network must keep its order while these rows exist or
@@ -103,8 +103,8 @@ Partial Public Class Form1
         NetworkSearchForm.selected_network = Network(index).reg
         ' The first text box of a row is the control added straight after its radio button, so
         ' this +1 depends on the Controls.Add order in SortNetworks.
-        sidBit = NetworkSearchForm.NetworkSearchTextBox.Controls.IndexOf(sender)
-        NetworkSearchForm.NetworkSearchTextBox.Controls(sidBit + 1).Focus()
+        boxIndex = NetworkSearchForm.NetworkSearchTextBox.Controls.IndexOf(sender)
+        NetworkSearchForm.NetworkSearchTextBox.Controls(boxIndex + 1).Focus()
 
 
         ' NewNetworkData must hold at least 14 bytes. This handler fills positions 0 to 13 and
@@ -222,8 +222,8 @@ Partial Public Class Form1
 
             Me.DDoDiagnosticsToolStripMenuItem.PerformClick()
         Catch ex As Exception
-            Dim mydetails As New ResourceHandler
-            MessageBox.Show(mydetails.GetTranslatedString("SerialPortSetupError"), mydetails.GetTranslatedString("Error_"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Dim ResHandler As New ResourceHandler
+            MessageBox.Show(ResHandler.GetTranslatedString("SerialPortSetupError"), ResHandler.GetTranslatedString("Error_"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     ''' <summary>
@@ -257,8 +257,8 @@ Partial Public Class Form1
             End If
             Form5.TextBox1.Text = "TX>" + vbCrLf + TXData + vbCrLf + Form5.TextBox1.Text
         Catch ex As Exception
-            Dim mydetails As New ResourceHandler
-            MessageBox.Show(mydetails.GetTranslatedString("SerialPortSetupError"), mydetails.GetTranslatedString("Error_"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Dim ResHandler As New ResourceHandler
+            MessageBox.Show(ResHandler.GetTranslatedString("SerialPortSetupError"), ResHandler.GetTranslatedString("Error_"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub E8ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles E8ToolStripMenuItem.Click

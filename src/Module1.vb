@@ -449,7 +449,7 @@ Module Module1
 
     Public Sub update_display_message_box(ByRef reference As Message_Respone, ByVal success As Boolean)
         Dim i As Integer
-        Dim allLinez() As String
+        Dim allLines() As String
         Dim str As String
         Dim j As Integer
         Dim translated As New ResourceHandler
@@ -463,10 +463,10 @@ Module Module1
                     ' last line, the waiting prompt, is replaced by the result. A later call
                     ' replaces that result line in the same way. Any earlier non-blank lines are
                     ' joined with no break between them.
-                    allLinez = Form4.TextBox2.Lines
+                    allLines = Form4.TextBox2.Lines
                     Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                    For i = 0 To allLinez.GetUpperBound(0) - 1
-                        Form4.TextBox2.Text &= allLinez(i)
+                    For i = 0 To allLines.GetUpperBound(0) - 1
+                        Form4.TextBox2.Text &= allLines(i)
                     Next
                     Form4.TextBox2.Text &= vbCrLf
                     ' The MISSING case reads Missing_Map later, so the confirmation map is kept here.
@@ -510,10 +510,10 @@ Module Module1
                     Form4.TextBox2.ForeColor = Color.Green
                     message_end = True
                 Else
-                    allLinez = Form4.TextBox2.Lines
+                    allLines = Form4.TextBox2.Lines
                     Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                    For i = 0 To allLinez.GetUpperBound(0) - 1
-                        Form4.TextBox2.Text &= allLinez(i)
+                    For i = 0 To allLines.GetUpperBound(0) - 1
+                        Form4.TextBox2.Text &= allLines(i)
                     Next
                     Form4.TextBox2.Text &= vbCrLf
                     ' Delivery alone does not set message_end. The dialog keeps waiting until the
@@ -529,11 +529,11 @@ Module Module1
                 End If
             Case Message_Respone.STATUS
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 ' On failure the waiting line is removed and a blank line is added, but
@@ -546,11 +546,11 @@ Module Module1
 
             Case Message_Respone.ID
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 If success Then
@@ -561,11 +561,11 @@ Module Module1
 
             Case Message_Respone.FAULTS
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 If success Then
@@ -577,11 +577,11 @@ Module Module1
 
             Case Message_Respone.EEPROM
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 ' success means a fault events record was found, so the outcome shown in
@@ -598,11 +598,11 @@ Module Module1
 
             Case Message_Respone.BATTERY
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 If success Then
@@ -613,13 +613,13 @@ Module Module1
 
             Case Message_Respone.SIDMAP
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 ' Only one leading break is restored here against three in the other cases, so the
                 ' text moves two lines higher above the node list.
                 Form4.TextBox2.Text = vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 If success Then
@@ -660,10 +660,10 @@ Module Module1
 
             Case Message_Respone.MISSING
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf
                 ' success is ignored here. The list comes from Missing_Map as last set, for
@@ -696,11 +696,11 @@ Module Module1
                 message_end = True
             Case Message_Respone.BUZZERCHECK
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf & vbCrLf
                 ' success means a buzzer fault was found. Both branches end the dialog.
@@ -717,11 +717,11 @@ Module Module1
                 End If
             Case Message_Respone.DIAGNOSTIC
 
-                allLinez = Form4.TextBox2.Lines
+                allLines = Form4.TextBox2.Lines
 
                 Form4.TextBox2.Text = vbCrLf & vbCrLf & vbCrLf
-                For i = 0 To allLinez.GetUpperBound(0) - 1
-                    Form4.TextBox2.Text &= allLinez(i)
+                For i = 0 To allLines.GetUpperBound(0) - 1
+                    Form4.TextBox2.Text &= allLines(i)
                 Next
                 Form4.TextBox2.Text &= vbCrLf & vbCrLf
                 If success Then

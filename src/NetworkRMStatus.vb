@@ -25,7 +25,7 @@ Public Class NetworkRMStatus
 
     End Sub
     'the actions to take if the window is closed with the X
-    Private Sub NetworkRMStatusCancelButton_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub NetworkRMStatus_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Closing with the X also asks work to stop, even without a Cancel click.
         RequestAbort = True
         Me.Dispose()

@@ -10,7 +10,7 @@ Public Class NetworkSearchForm
     End Sub
 
     Private Sub JoinButton_Click(sender As Object, e As EventArgs) Handles NetworkJoinButton.Click
-        Dim useless As Integer
+        Dim elapsed As Integer
         If External_Hacking Then
             ' A running detection is stopped first, so the found networks are sorted and the
             ' spinner is reset before joining.
@@ -44,9 +44,9 @@ Public Class NetworkSearchForm
             Do
                 Dim stop_time As DateTime = Now
                 Dim diff As TimeSpan = stop_time - start_time
-                useless = diff.Seconds
+                elapsed = diff.Seconds
                 Application.DoEvents()
-            Loop Until useless >= 4 'New waiting time for joining processes
+            Loop Until elapsed >= 4 'New waiting time for joining processes
 
             Form1.DDoDiagnosticsToolStripMenuItem4.PerformClick()
 
@@ -56,13 +56,13 @@ Public Class NetworkSearchForm
             Loop
             start_time = Now
 
-            ' useless is an Integer, so this pause actually lasts 3 whole seconds, not 2.5.
+            ' elapsed is an Integer, so this pause actually lasts 3 whole seconds, not 2.5.
             Do
                 Dim stop_time As DateTime = Now
                 Dim diff As TimeSpan = stop_time - start_time
-                useless = diff.Seconds
+                elapsed = diff.Seconds
                 Application.DoEvents()
-            Loop Until useless >= 2.5
+            Loop Until elapsed >= 2.5
 
 
             Form4.Button1.PerformClick()                        ' Call to display network topology
@@ -90,12 +90,12 @@ Public Class NetworkSearchForm
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles NetworkSearchTextBox.TextChanged
+    Private Sub NetworkSearchTextBox_TextChanged(sender As Object, e As EventArgs) Handles NetworkSearchTextBox.TextChanged
 
     End Sub
 
     Private Sub DetectButton_Click(sender As Object, e As EventArgs) Handles NetworkDetectButton.Click
-        Dim return_message As Byte() = {&H3E, &H7A}
+        Dim search_request As Byte() = {&H3E, &H7A}
         Dim rm As New ResourceHandler
 
 
@@ -108,7 +108,7 @@ Public Class NetworkSearchForm
             PictureBox1.Visible = False
             Label1.Visible = False
         Else
-            SerialPort1.Write(return_message, 0, 2)
+            SerialPort1.Write(search_request, 0, 2)
             ' Timer3 handles the timeout for the detection started by this two-byte request.
             Form1.Timer3.Enabled = True                     ' Timer to detect network timeout   
 
@@ -143,13 +143,13 @@ Public Class NetworkSearchForm
     End Sub
     Private Sub NetworkSearchGroupBox_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim g As Graphics = e.Graphics
-        Dim thick_pen As New Pen(Color.Orange, 1)
+        Dim myPen As New Pen(Color.Orange, 1)
         Dim box As Rectangle = CType(sender, Control).ClientRectangle
-        g.DrawLine(thick_pen, 0, 0, 0, box.Height - 1)
-        g.DrawLine(thick_pen, 0, 0, box.Width - 1, 0)
-        g.DrawLine(thick_pen, box.Width - 1, 0, box.Width - 1, box.Height - 1)
-        g.DrawLine(thick_pen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
-        thick_pen.Dispose()
+        g.DrawLine(myPen, 0, 0, 0, box.Height - 1)
+        g.DrawLine(myPen, 0, 0, box.Width - 1, 0)
+        g.DrawLine(myPen, box.Width - 1, 0, box.Width - 1, box.Height - 1)
+        g.DrawLine(myPen, box.Width - 1, box.Height - 1, 0, box.Height - 1)
+        myPen.Dispose()
     End Sub
 
     Private Sub NetworkSearchForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

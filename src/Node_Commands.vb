@@ -10,14 +10,14 @@ Public Class Node_Commands
     Public index As Integer
     Public reference As Integer
     Dim current_sender As Object
-    Dim gcounter As Integer = 0
+    Dim test_count As Integer = 0
     Dim strList As New List(Of String)
     ''' <summary>
-    ''' Upper bound 16 gives 17 slots, but Form3_Load creates only 0 to 15.
+    ''' Upper bound 16 gives 17 slots, but Node_Commands_Load creates only 0 to 15.
     ''' </summary>
     Dim StatusLED(16) As PictureBox
     '**************************************************************************************************************
-    Private Sub Form3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Node_Commands_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Timer2 starts off so repeated testing begins only on request. Timer1 starts the
         ' one-second refresh. The border paint handlers are attached here rather than in the
         ' designer.
@@ -80,7 +80,7 @@ Public Class Node_Commands
         ' With TESTING set, the click toggles Timer2, which repeats the test every 1.5 seconds.
         ' Otherwise a single test is sent.
         If TESTING = True Then
-            gcounter = 0
+            test_count = 0
             If Timer2.Enabled = True Then
                 Timer2.Enabled = False
                 Timer2.Stop()
@@ -107,13 +107,13 @@ Public Class Node_Commands
         ' Hex gives one digit below 16, so the leading 0 keeps the SID two characters wide. For
         ' example, index 5 sends ">T 05, n" and index 26 sends ">T 1A, n".
         If index < 16 Then
-            ' gcounter is appended as a running count and goes up by one on every test sent. It
+            ' test_count is appended as a running count and goes up by one on every test sent. It
             ' resets to 0 when repeated testing is toggled.
-            msg = ">T 0" & Hex(index) & ", " & gcounter
-            gcounter += 1
+            msg = ">T 0" & Hex(index) & ", " & test_count
+            test_count += 1
         Else
-            msg = ">T " & Hex(index) & ", " & gcounter
-            gcounter += 1
+            msg = ">T " & Hex(index) & ", " & test_count
+            test_count += 1
         End If
         SerialPort1.Write(msg)
         Form5.TextBox1.Text = "TX>" & Chr(13) & Chr(10) & msg _
@@ -152,7 +152,7 @@ ervr:
     ' REQUEST DEVICE STATUS.....send S<RID> command to request node respond with 0x70
     '                                                               FS [NodeID]  
     '**************************************************************************************************************************************************
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles StatusButton.Click
+    Private Sub StatusButton_Click(sender As Object, e As EventArgs) Handles StatusButton.Click
         Dim msg As String
         Form1.SetMonitorTargetSID(index)
         'to send TG0154
@@ -177,7 +177,7 @@ ervr:
     'iterating into the current index of the node clicked and send command.
     '72 SID_T
     ' *************************************************************************************************************************************************
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles FaultButton.Click
+    Private Sub FaultButton_Click(sender As Object, e As EventArgs) Handles FaultButton.Click
         Dim msg As String
 
         Dim dev_id(3) As Byte
@@ -228,7 +228,7 @@ ervr:
     '                                               <settings><SMAVP><id> xxxxxxx
     '                                                                               FID [NodeID]  
     '**************************************************************************************************************************************************
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles IDButton.Click
+    Private Sub IDButton_Click(sender As Object, e As EventArgs) Handles IDButton.Click
         Dim msg As String
         Dim arr(3) As Byte
 
@@ -262,7 +262,7 @@ ervr:
     '   CO_REQ = 0x001A, HEAD_REQ  = 0x001C,  SVP_REQ   = 0x0020,    FULL_REQ = 0x002D
     '   ALL_REQ = 0x003F
     '*****************************************************************************************************************************************************
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles EventsButton.Click
+    Private Sub EventsButton_Click(sender As Object, e As EventArgs) Handles EventsButton.Click
         Dim msg As String
         Dim dev_id(3) As Byte
         Dim mod_id(2) As Byte
@@ -301,7 +301,7 @@ ervr:
     ' Request Battery Voltage......send B<RID> command to get battery voltage
     '                                                                 VR [RID] 
     '*****************************************************************************
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles BatteryButton.Click
+    Private Sub BatteryButton_Click(sender As Object, e As EventArgs) Handles BatteryButton.Click
         Dim msg As String
         Dim dev_id(3) As Byte
         Dim mod_id(2) As Byte
@@ -567,7 +567,7 @@ ervr:
         '*****************************************************************************************
         If Form1.Model(index) = "WST-632" Then
             ' WST-632 gets two extra rows after the fault rows. Only StatusLED(0) to StatusLED(15)
-            ' are created in Form3_Load, so the non-NA fault names plus these two rows must not
+            ' are created in Node_Commands_Load, so the non-NA fault names plus these two rows must not
             ' exceed 16 slots.
             StatusLED(counter).Visible = True
             status_message = status_message & "Buzzer Status:"

@@ -22,13 +22,13 @@ Public Class Update
         Dim url As String = "http://ralviren.eu/Programmierer/downloads/"
         Dim req As HttpWebRequest = WebRequest.Create(url)
         Try
-            Dim mineAll As MatchCollection
+            Dim matches As MatchCollection
             Dim regex As New Regex(GetDirectoryListingRegexForUrl(url))
             Using reader As New StreamReader(req.GetResponse().GetResponseStream())
-                mineAll = regex.Matches(reader.ReadToEnd())
+                matches = regex.Matches(reader.ReadToEnd())
             End Using
-            If mineAll.Count > 0 Then
-                For Each _match As Match In mineAll
+            If matches.Count > 0 Then
+                For Each _match As Match In matches
                     If _match.Success Then
                         Console.WriteLine(_match.Groups("name"))
                     End If

@@ -26,11 +26,11 @@ Public Class DeviceStatusXML
         '
         ' Saves the Network_Details
         '
-        Dim network_detatils_node As XmlNode = document.CreateElement("Network_Details")
-        document.AppendChild(network_detatils_node)
+        Dim network_details_node As XmlNode = document.CreateElement("Network_Details")
+        document.AppendChild(network_details_node)
 
         Dim site_details_node As XmlElement = document.CreateElement("Site_Details")
-        network_detatils_node.AppendChild(site_details_node)
+        network_details_node.AppendChild(site_details_node)
         Dim name As XmlElement = document.CreateElement("Name")
         name.InnerText = Form1.NetSite.Name
         site_details_node.AppendChild(name)
@@ -56,7 +56,7 @@ Public Class DeviceStatusXML
         site_details_node.AppendChild(date_time)
 
         Dim installer_details As XmlNode = document.CreateElement("Installer_Details")
-        network_detatils_node.AppendChild(installer_details)
+        network_details_node.AppendChild(installer_details)
         Dim name_install As XmlElement = document.CreateElement("Name")
         name_install.InnerText = Form1.Installer.Name
         installer_details.AppendChild(name_install)
@@ -70,7 +70,7 @@ Public Class DeviceStatusXML
         installer_details.AppendChild(country_install)
 
         Dim id_details As XmlNode = document.CreateElement("ID_Details")
-        network_detatils_node.AppendChild(id_details)
+        network_details_node.AppendChild(id_details)
         Dim net_id As XmlElement = document.CreateElement("Network_ID")
         ' Each value keeps its own trailing comma because Deserialise finds every value by its
         ' next comma. Example: 12, 34, 56 is written as "12,34,56,". Without the last comma, the
@@ -82,7 +82,7 @@ Public Class DeviceStatusXML
         id_details.AppendChild(net_map)
 
         Dim node_details As XmlNode = document.CreateElement("Node_Details")
-        network_detatils_node.AppendChild(node_details)
+        network_details_node.AppendChild(node_details)
 
         ' Each Form1.Node slot holds a SID number, and that number indexes the per-device arrays
         ' below.
@@ -183,11 +183,11 @@ Public Class DeviceStatusXML
             document.Load(stream)
         End Using
 
-        Dim network_detail_node As XmlNode = document.SelectSingleNode("Network_Details/Site_Details")
+        Dim site_details_node As XmlNode = document.SelectSingleNode("Network_Details/Site_Details")
 
         ' Nothing has been changed yet at this point, so a file without Site_Details leaves
         ' current data untouched.
-        If network_detail_node Is Nothing Then
+        If site_details_node Is Nothing Then
             Throw New Exception("Incompatible File Format")
         End If
 
@@ -195,37 +195,37 @@ Public Class DeviceStatusXML
         ' From here on, a failure such as a missing Installer_Details leaves nodes cleared and
         ' site fields already replaced.
         Form1.clear_nodes()
-        Dim container As XmlElement = network_detail_node.SelectSingleNode("Name")
+        Dim container As XmlElement = site_details_node.SelectSingleNode("Name")
         If (container IsNot Nothing) Then
             Form1.NetSite.Name = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("Address"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("Address"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.Address = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("City"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("City"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.City = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("Country"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("Country"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.Country = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("Post_Code"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("Post_Code"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.PostCode = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("Owner"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("Owner"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.Owner = container.InnerText
         End If
 
-        container = CType(network_detail_node.SelectSingleNode("Site_Date"), XmlElement)
+        container = CType(site_details_node.SelectSingleNode("Site_Date"), XmlElement)
         If (container IsNot Nothing) Then
             Form1.NetSite.CreatedDate = CDate(container.InnerText)
         End If
@@ -249,29 +249,29 @@ Public Class DeviceStatusXML
             Form1.Installer.Country = container.InnerText
         End If
 
-        Dim network_details_node As XmlNode = document.SelectSingleNode("Network_Details/ID_Details")
-        Dim delimint_point As Integer
+        Dim id_details_node As XmlNode = document.SelectSingleNode("Network_Details/ID_Details")
+        Dim delimiter_point As Integer
         Dim tempstring As String
-        container = CType(network_details_node.SelectSingleNode("Network_ID"), XmlElement)
+        container = CType(id_details_node.SelectSingleNode("Network_ID"), XmlElement)
         If (container IsNot Nothing) Then
             tempstring = container.InnerText
-            delimint_point = tempstring.IndexOf(",")
+            delimiter_point = tempstring.IndexOf(",")
             ' Mid is 1-based and IndexOf is 0-based, so a length equal to the comma's index takes
             ' exactly the text before it. CByte throws OverflowException outside 0–255.
-            Form1.ThisNetwork.MeshMagic0 = CByte(Val(Mid(tempstring, 1, delimint_point)))
+            Form1.ThisNetwork.MeshMagic0 = CByte(Val(Mid(tempstring, 1, delimiter_point)))
 
-            ' The comma sits at 1-based position delimint_point + 1, so + 2 starts just after it.
+            ' The comma sits at 1-based position delimiter_point + 1, so + 2 starts just after it.
             ' Example: "12,34,56," becomes "34,56,".
-            tempstring = Mid(tempstring, delimint_point + 2)
-            delimint_point = tempstring.IndexOf(",")
-            Form1.ThisNetwork.MeshMagic1 = CByte(Val(Mid(tempstring, 1, delimint_point)))
+            tempstring = Mid(tempstring, delimiter_point + 2)
+            delimiter_point = tempstring.IndexOf(",")
+            Form1.ThisNetwork.MeshMagic1 = CByte(Val(Mid(tempstring, 1, delimiter_point)))
 
-            tempstring = Mid(tempstring, delimint_point + 2)
-            delimint_point = tempstring.IndexOf(",")
-            Form1.ThisNetwork.MeshMagic2 = CByte(Val(Mid(tempstring, 1, delimint_point)))
+            tempstring = Mid(tempstring, delimiter_point + 2)
+            delimiter_point = tempstring.IndexOf(",")
+            Form1.ThisNetwork.MeshMagic2 = CByte(Val(Mid(tempstring, 1, delimiter_point)))
         End If
 
-        container = CType(network_details_node.SelectSingleNode("Network_Map"), XmlElement)
+        container = CType(id_details_node.SelectSingleNode("Network_Map"), XmlElement)
         If (container IsNot Nothing) Then
             ' TryParse reads all 64 bits and leaves 0 for empty or non-numeric text.
             ULong.TryParse(container.InnerText, Form1.Mesh_Map)
@@ -302,16 +302,16 @@ Public Class DeviceStatusXML
             container = CType(Node.SelectSingleNode("Device_ID"), XmlElement)
             If (container IsNot Nothing) Then
                 tempstring = container.InnerText
-                delimint_point = tempstring.IndexOf(",")
-                Form1.Device_ID(sid_number, 0) = CInt(Val(Mid(tempstring, 1, delimint_point)))
+                delimiter_point = tempstring.IndexOf(",")
+                Form1.Device_ID(sid_number, 0) = CInt(Val(Mid(tempstring, 1, delimiter_point)))
 
-                tempstring = Mid(tempstring, delimint_point + 2)
-                delimint_point = tempstring.IndexOf(",")
-                Form1.Device_ID(sid_number, 1) = CInt(Val(Mid(tempstring, 1, delimint_point)))
+                tempstring = Mid(tempstring, delimiter_point + 2)
+                delimiter_point = tempstring.IndexOf(",")
+                Form1.Device_ID(sid_number, 1) = CInt(Val(Mid(tempstring, 1, delimiter_point)))
 
-                tempstring = Mid(tempstring, delimint_point + 2)
-                delimint_point = tempstring.IndexOf(",")
-                Form1.Device_ID(sid_number, 2) = CInt(Val(Mid(tempstring, 1, delimint_point)))
+                tempstring = Mid(tempstring, delimiter_point + 2)
+                delimiter_point = tempstring.IndexOf(",")
+                Form1.Device_ID(sid_number, 2) = CInt(Val(Mid(tempstring, 1, delimiter_point)))
             End If
 
             container = CType(Node.SelectSingleNode("Model"), XmlElement)
@@ -322,12 +322,12 @@ Public Class DeviceStatusXML
             container = CType(Node.SelectSingleNode("Model_ID"), XmlElement)
             If (container IsNot Nothing) Then
                 tempstring = container.InnerText
-                delimint_point = tempstring.IndexOf(",")
-                Form1.Mod_ID(sid_number, 0) = CInt(Val(Mid(tempstring, 1, delimint_point)))
+                delimiter_point = tempstring.IndexOf(",")
+                Form1.Mod_ID(sid_number, 0) = CInt(Val(Mid(tempstring, 1, delimiter_point)))
 
-                tempstring = Mid(tempstring, delimint_point + 2)
-                delimint_point = tempstring.IndexOf(",")
-                Form1.Mod_ID(sid_number, 1) = CInt(Val(Mid(tempstring, 1, delimint_point)))
+                tempstring = Mid(tempstring, delimiter_point + 2)
+                delimiter_point = tempstring.IndexOf(",")
+                Form1.Mod_ID(sid_number, 1) = CInt(Val(Mid(tempstring, 1, delimiter_point)))
             End If
 
             container = CType(Node.SelectSingleNode("Priority"), XmlElement)

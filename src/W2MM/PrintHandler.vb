@@ -728,22 +728,22 @@ Namespace W2MM
                         Dim fault As Integer
                         Dim fault2 As Integer
                         Dim fault3 As Integer
-                        Dim foultMsg As String
+                        Dim faultMsg As String
                         For i As Integer = 0 To Number_Of_Nodes - 1
-                            foultMsg = ""
+                            faultMsg = ""
 
                             ' Bit 0 of FS maps to Name(0), bit 1 to Name(1) and so on. For
                             ' example, 0x05 lists Name(0) and Name(2). "NA" entries are skipped.
                             ' The test fault > 0 also excludes the -1 "not read" value.
                             fault = Form1.FS(Form1.Node(i))
                             If fault > 0 Then
-                                foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- "
+                                faultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- "
                                 ' status(DT) is read right after this call, so the call has to
                                 ' stay before the loop for each node.
                                 Form1.GetDeviceType(Form1.Model(Form1.Node(i)))
                                 For index As Integer = 0 To status(DT).Name.Count - 1
                                     If (fault And &H1) Then
-                                        If status(DT).Name(index) <> "NA" Then foultMsg += status(DT).Name(index) + ","
+                                        If status(DT).Name(index) <> "NA" Then faultMsg += status(DT).Name(index) + ","
                                     End If
                                     fault = fault >> 1
                                 Next
@@ -756,17 +756,17 @@ Namespace W2MM
                                 ' reported when BuzzerFailed is set. Whichever fault comes first
                                 ' starts the "Unit:" prefix.
                                 If (fault2 And SmokeFaults.OnBase) = 0 Then
-                                    If foultMsg = "" Then
-                                        foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- OffBase,"
+                                    If faultMsg = "" Then
+                                        faultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- OffBase,"
                                     Else
-                                        foultMsg += "Off Base,"
+                                        faultMsg += "Off Base,"
                                     End If
                                 End If
                                 If (fault2 And SmokeFaults.BuzzerFailed) Then
-                                    If foultMsg = "" Then
-                                        foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Faulty Buzzer,"
+                                    If faultMsg = "" Then
+                                        faultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Faulty Buzzer,"
                                     Else
-                                        foultMsg += "Faulty Buzzer,"
+                                        faultMsg += "Faulty Buzzer,"
                                     End If
                                 End If
                             End If
@@ -774,10 +774,10 @@ Namespace W2MM
                             fault3 = Form1.CRITICAL_FAULTS(Form1.Node(i))
                             If fault3 > 0 Then
                                 If (fault3 And &H1) Then
-                                    If foultMsg = "" Then
-                                        foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Low RM Battery,"
+                                    If faultMsg = "" Then
+                                        faultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Low RM Battery,"
                                     Else
-                                        foultMsg += "Low RM Battery,"
+                                        faultMsg += "Low RM Battery,"
                                     End If
                                 End If
                             End If
@@ -787,10 +787,10 @@ Namespace W2MM
                                 ' Only a count of exactly 255 is reported. Lower non-zero counts
                                 ' are not.
                                 If fault4 = 255 Then
-                                    If foultMsg = "" Then
-                                        foultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Faulty RM,"
+                                    If faultMsg = "" Then
+                                        faultMsg = "Unit: " + Form1.Model(Form1.Node(i)) + " - " + Form1.NodeLocation(Form1.Node(i)) + "(Type of fault- Faulty RM,"
                                     Else
-                                        foultMsg += "Faulty RM,"
+                                        faultMsg += "Faulty RM,"
                                     End If
                                 End If
                             End If
@@ -798,9 +798,9 @@ Namespace W2MM
 
                             ' A unit appears only if at least one fault was found. The ")" closes
                             ' the "(Type of fault-" opened by whichever check came first.
-                            If foultMsg <> "" Then
-                                y = PrintTempNormalText(foultMsg + ")", x, y)
-                                If txtPrintFileExists Then PrintFile.WriteLine(foultMsg + ")" + vbNewLine)
+                            If faultMsg <> "" Then
+                                y = PrintTempNormalText(faultMsg + ")", x, y)
+                                If txtPrintFileExists Then PrintFile.WriteLine(faultMsg + ")" + vbNewLine)
                             End If
                         Next
 
@@ -813,19 +813,19 @@ Namespace W2MM
 
                         Dim j As Integer
                         Dim i As UInt64
-                        Dim foultMsg As String = ""
+                        Dim faultMsg As String = ""
                         For j = 0 To Number_Of_Nodes - 1
                             ' Bit n of Missing_Map marks node n as missing. For example, Node(j) =
                             ' 3 with Missing_Map = &H8 shifts to 1.
                             i = Form1.Missing_Map >> Form1.Node(j)
                             'missing node
                             If (i And 1) = 1 Then
-                                foultMsg += "Unit: " + Form1.Model(Form1.Node(j)) + " - " + Form1.NodeLocation(Form1.Node(j)) + vbNewLine
+                                faultMsg += "Unit: " + Form1.Model(Form1.Node(j)) + " - " + Form1.NodeLocation(Form1.Node(j)) + vbNewLine
                             End If
                         Next
-                        If foultMsg <> "" Then
-                            y = PrintTempNormalText(foultMsg, x, y)
-                            If txtPrintFileExists Then PrintFile.WriteLine(foultMsg)
+                        If faultMsg <> "" Then
+                            y = PrintTempNormalText(faultMsg, x, y)
+                            If txtPrintFileExists Then PrintFile.WriteLine(faultMsg)
                         End If
 
                     End If
