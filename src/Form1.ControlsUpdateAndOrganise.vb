@@ -187,7 +187,6 @@ Partial Public Class Form1
     '-----Software update section start---------------------------
     '-------------------------------------------------------------
     Private Sub CheckSoftwareUpdateProcessWork_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        Dim GetMetReslt As ResourceHandler = New ResourceHandler
         Dim LinkAddress As String
         Dim DownloadFile As String
         LinkAddress = "http://ralviren.eu/mm/download/"
@@ -282,10 +281,6 @@ Partial Public Class Form1
     '_________________________________________
 
     Private Sub ReorganiseNetworkToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReorganiseNetworkToolStripMenuItem.Click
-        Dim msg0 As Byte
-        Dim msg1 As Byte
-        Dim msg2 As Byte
-        Dim msg3 As Byte
         Dim i As Integer
         Dim lastSID As Integer
         Dim Str As String
@@ -311,15 +306,7 @@ Partial Public Class Form1
             Mid(Str, Str.Length, 1) = ")"
 
             If MsgBox(Str, vbYesNo, GetResourceString.GetTranslatedString("NetworkReOrganiseConfirmation")) = vbYes Then
-                msg0 = &H3E
-                msg1 = &H79
-                msg2 = lastSID
-                msg3 = &H40
-                Dim RawData(3) As Byte
-                RawData(0) = msg0
-                RawData(1) = msg1
-                RawData(2) = msg2
-                RawData(3) = msg3
+                Dim RawData() As Byte = {&H3E, &H79, lastSID, &H40}
 
                 SerialPort1.Write(RawData, 0, 4)
                 startime = Date.Now
@@ -459,7 +446,7 @@ Partial Public Class Form1
             If ((FS(Node(i)) <> -1) Or S_FAULT Or L_FAULT) Then
                 NumOfnodesChecked = NumOfnodesChecked + 1
                 '--------------------------------------
-                If CBool(FS(Node(i)) > 0 Or RADIO_FAULT_COUNT(Node(i)) = 255 Or CRITICAL_FAULTS(Node(i)) > 0 Or S_FAULT Or L_FAULT) Then
+                If FS(Node(i)) > 0 Or RADIO_FAULT_COUNT(Node(i)) = 255 Or CRITICAL_FAULTS(Node(i)) > 0 Or S_FAULT Or L_FAULT Then
                     Result = True
                     NumOfnodesFaulty = NumOfnodesFaulty + 1
                 End If

@@ -251,7 +251,6 @@ Partial Public Class Form1
     Private Function RequestID(sid As Integer) As Boolean
 
         Dim TrialNo As Integer = 0
-        Dim buf As String
         Dim data As Byte() = New Byte() {&HD3, &H6, sid, &H1}
         'clear abort flag
         RequestAbort = False
@@ -264,12 +263,6 @@ Partial Public Class Form1
 
             Form5.TextBox1.Text = "Request ID Information, SID" & sid.ToString & " ,Trial " & TrialNo.ToString & vbNewLine & NormalMessageBarrier & vbNewLine & Form5.TextBox1.Text
             SerialPort1.Write(data, 0, 4)
-            ' Pads the SID to two hex digits. For example, sid 10 gives 0x0A.
-            If sid < 16 Then
-                buf = "0xD3 0x06 0x0" & Hex(sid) & " 0x01"
-            Else
-                buf = "0xD3 0x06 0x" & Hex(sid) & " 0x01"
-            End If
 
             Dim myTimer As DateTime = DateTime.Now
             Dim Delay As TimeSpan
@@ -385,7 +378,6 @@ Partial Public Class Form1
     Private Function RequestFaultEvents(sid As Integer) As Boolean
         Dim TrialNo As Integer = 0
         Dim RESET_FAULT_EVENTS As Byte = &H74
-        Dim buf As String
         ' Same layout as the fault details request, but starting with 0xC5 and ending with &H74.
         Dim data As Byte() = New Byte() {&HC5, Device_ID(sid, 0), Device_ID(sid, 1), Device_ID(sid, 2), Mod_ID(sid, 0), Mod_ID(sid, 1), RESET_FAULT_EVENTS}
         Dim respdelay As DateTime
@@ -401,7 +393,6 @@ Partial Public Class Form1
 
             SerialPort1.Write(data, 0, 7)
             Form5.TextBox1.Text = "Request Fault Events, SID" & sid.ToString & " ,Trial " & TrialNo.ToString & vbNewLine & NormalMessageBarrier & vbNewLine & Form5.TextBox1.Text
-            buf = "0xC5, Target Device ID, Target Model, 0x" & Hex(RESET_FAULT_EVENTS)
 
             respdelay = DateTime.Now
             Do
@@ -632,7 +623,7 @@ Partial Public Class Form1
         For counter = 0 To 7
             Map(counter) = CType(remaining_map And &HFF&, Byte)
             map_byte = Map(counter)
-            remaining_map = CType(remaining_map >> 8, ULong)
+            remaining_map = remaining_map >> 8
             For counter2 = 1 To 8
 
                 If ((map_byte And &H1) <> 0) Then
@@ -654,7 +645,7 @@ Partial Public Class Form1
             Next 'counter2
         Next 'counter
 
-        mesh_id = CType(ThisNetwork.MeshMagic0, Integer)
+        mesh_id = ThisNetwork.MeshMagic0
 
         Dim resourcehandler As New ResourceHandler
         Label2.Text = resourcehandler.GetTranslatedString("MeshID") & mesh_id

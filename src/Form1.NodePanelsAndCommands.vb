@@ -26,7 +26,6 @@ Partial Public Class Form1
         Node_Commands.LocationPictureBox.BackgroundImage = PctArray(ref).BackgroundImage
         Node_Commands.LocationTextBox.Text = NodeLocation(Node(ref))
         Node_Commands.CommentsTextBox.Text = NodeComments(Node(ref))
-        Dim ResHandler As New ResourceHandler
         Node_Commands.SIDTextBox.Text = vbCrLf & CStr(Node_Commands.index)
         Node_Commands.Select()
         Node_Commands.Show()
@@ -37,9 +36,7 @@ Partial Public Class Form1
 
     Public Function get_image(ByVal ref As Integer) As Bitmap
 
-        Dim bmp1 As Bitmap
-        bmp1 = PctArray(ref).BackgroundImage
-        Return bmp1
+        Return PctArray(ref).BackgroundImage
 
     End Function
 
@@ -425,10 +422,10 @@ Partial Public Class Form1
                 ' reports it.
                 If Not (Node(i - 1) = inst_id) Then
                     Dim byte_array(3) As Byte
-                    byte_array(0 + 4 - 4) = &H3E ' >
-                    byte_array(1 + 4 - 4) = &H79 ' y
-                    byte_array(2 + 4 - 4) = CByte((Node(i - 1)))   ' Node
-                    byte_array(3 + 4 - 4) = &H40   ' @
+                    byte_array(0) = &H3E ' >
+                    byte_array(1) = &H79 ' y
+                    byte_array(2) = CByte(Node(i - 1))   ' Node
+                    byte_array(3) = &H40   ' @
                     SerialPort1.Write(byte_array, 0, 4)
                     Dim T1 As DateTime = Now
                     Dim T2 As DateTime
@@ -511,7 +508,7 @@ Partial Public Class Form1
                     NetworkRMStatus.NetworkRMStatusLabel.Text = "Checking node " + Node(i).ToString + "....."
                     Dim row As Integer = NetworkRMStatus.DataGridRMFirmware.Rows.Add()
                     NetworkRMStatus.DataGridRMFirmware.Rows.Item(row).Selected = True
-                    NetworkRMStatus.DataGridRMFirmware.Item(0, row).Value = CInt(Node(i))
+                    NetworkRMStatus.DataGridRMFirmware.Item(0, row).Value = Node(i)
                     fail_id = Node(i)
 
                     ' The fault fields are reset first, so values from an earlier report cannot be
@@ -527,7 +524,7 @@ Partial Public Class Form1
                     ' Firmware is shown only when the response flag is -1. Other values leave the
                     ' row with just the node ID.
                     If (RequestRemoteStatusResponse = -1) Then
-                        NetworkRMStatus.DataGridRMFirmware.Item(1, row).Value = CStr(NodeLocation(Node(i)))
+                        NetworkRMStatus.DataGridRMFirmware.Item(1, row).Value = NodeLocation(Node(i))
                         NetworkRMStatus.DataGridRMFirmware.Item(2, row).Value = "0x" + Hex(FW_REV(Node(i)))
                         ' A revision up to 239 (0xEF) passes, except 207 (0xCF). For example, 0x20
                         ' is OK, while 0xCF and 0xF0 both need replacing.

@@ -5,7 +5,6 @@ Partial Public Class Form1
 
     Sub SortNetworks()
 
-        Dim MyResources As New ResourceHandler
         Dim index As Integer
 
         For i As Integer = 1 To NetworkCounts

@@ -1064,8 +1064,6 @@ Module Module1
             ' full year. A new file starts each day.
             Dim LOGFILENAME As String = filename & "\\MM " & Date.Now.ToString("dd-MMM-yyy") & ".txt"
             Dim result As String = "No error"
-
-            Dim str As String = s
             Try
 
                 If Not Directory.Exists(filename) Then Directory.CreateDirectory(filename)
@@ -1075,7 +1073,7 @@ Module Module1
 
                     ' Create a file to write to.
                     Using sw As StreamWriter = File.CreateText(LOGFILENAME)
-                        result = str & vbCrLf & "Start Log at-- " & Date.Now & vbCrLf
+                        result = s & vbCrLf & "Start Log at-- " & Date.Now & vbCrLf
                         sw.WriteLine(result)
 
 
@@ -1083,7 +1081,7 @@ Module Module1
 
                 Else
                     Using sw As StreamWriter = File.AppendText(LOGFILENAME)
-                        result = TimeOfDay & "  " & str
+                        result = TimeOfDay & "  " & s
                         sw.WriteLine(result)
 
                     End Using

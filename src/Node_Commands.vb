@@ -427,7 +427,6 @@ ervr:
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Dim id_value As Integer
-        Dim str As String
         Dim value As Integer
         Dim float_val As Single
 
@@ -442,7 +441,7 @@ ervr:
         ' In this tick, -1 in any Form1 per-node array means no reply has been received yet. The
         ' label is still written, with the value left blank.
         If (Form1.FW_REV(index) <> -1) Then
-            status_message = status_message & "0x" & Hex(Form1.FW_REV(index)).ToString
+            status_message = status_message & "0x" & Hex(Form1.FW_REV(index))
         End If
         status_message = status_message & Chr(13) & Chr(10) & Chr(13) & Chr(10)
         status_message = status_message & rHandler.GetTranslatedString("RMBatteryVoltage") & vbTab & Space(4)
@@ -473,8 +472,7 @@ ervr:
             End If
         End If
         status_message = status_message & Chr(13) & Chr(10)
-        str = status_message
-        StatusTextBox.Text = str
+        StatusTextBox.Text = status_message
 
         value = Form1.FS(index)
         ' Picks which status() table supplies the fault names. Unlisted models fall back to the
@@ -612,8 +610,7 @@ ervr:
         For j As Integer = counter To 15
             StatusLED(j).Visible = False
         Next
-        str = status_message
-        FaultTextBox.Text = str
+        FaultTextBox.Text = status_message
 
         status_message = "Model:" & vbTab & vbTab & Form1.Model(index) & Chr(13) & Chr(10)
         status_message = status_message & rHandler.GetTranslatedString("DeviceID") & vbTab
@@ -626,18 +623,16 @@ ervr:
             id_value = (id_value << 8) + Form1.Device_ID(index, 0)
         End If
 
-        str = status_message
         ' Pads to at least seven digits, so 1234 shows as 0001234. The 24-bit maximum, 16777215,
         ' shows all eight digits.
-        IDTextBox.Text = str & Format(id_value, "0000000")
+        IDTextBox.Text = status_message & Format(id_value, "0000000")
 
         status_message = Chr(13) & Chr(10) & rHandler.GetTranslatedString("BatteryVoltage") & ":" & vbTab
         If (Form1.BV(index) <> -1) Then
             status_message = status_message & Form1.BV(index) & "mv"
         End If
         status_message = status_message & Chr(13) & Chr(10)
-        str = status_message
-        BatteryTextBox.Text = str
+        BatteryTextBox.Text = status_message
 
 
         status_message = Chr(13) & Chr(10)
@@ -654,8 +649,7 @@ ervr:
             EventsTextBox.ForeColor = Color.Red
         End If
         status_message = status_message & Chr(13) & Chr(10)
-        str = status_message
-        EventsTextBox.Text = str
+        EventsTextBox.Text = status_message
         ' The picture is looked up by reference, not index, and reloaded every second.
         LocationPictureBox.BackgroundImage = My.Forms.Form1.get_image(reference)
         ' The Request Map tooltip shows the latest NodeMap text for this node, updated every tick.
@@ -674,7 +668,6 @@ ervr:
 
     Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -730,7 +723,6 @@ ervr:
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -778,7 +770,6 @@ ervr:
 
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -825,7 +816,6 @@ ervr:
 
     Public Sub SendFaultCommand(ByVal flags As Byte)
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -875,7 +865,6 @@ ervr:
     '***************************************************************************************************************************
     Public Sub SendFaultDetailsCommand(ByVal flags As UInt16)
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -953,7 +942,6 @@ ervr:
 
     Public Sub SendNotifySIDCommand(ByVal target As Byte, ByVal flags As Byte)
 
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'Before sending command to any device in the network send comm byte over
@@ -1005,7 +993,6 @@ ervr:
     End Sub
 
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -1048,7 +1035,6 @@ ervr:
     End Sub
 
     Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
-        Dim msg As String
         Dim arr(3) As Byte
         '*************************************************************************
         'send G95<wait 2 sec><clear buffer> - return with g<sid><mod resp>
@@ -1220,7 +1206,6 @@ ervr:
         '****************************************************************************************************************************************
         ' test to make sure the  node is online and it responded to the test command.
         '****************************************************************************************************************************************
-        Dim temp As UInt64
         Try
             Form1.SetMonitorTargetSID(index)
             ' Sends the plain test command without the sequence count used by
@@ -1243,7 +1228,6 @@ ervr:
 
     Private Sub RequestMapButton_Click(sender As Object, e As EventArgs) Handles RequestMapButton.Click
 
-        Dim temp As UInt64
         Try
             Form1.SetMonitorTargetSID(index)
             Form5.TextBox1.Text = "Request Remote SID Map" & vbCrLf & NormalMessageBarrier & Chr(13) & Chr(10) & Form5.TextBox1.Text
@@ -1272,13 +1256,11 @@ ervr:
         ' do dt again to get the final result      performance issue and restart the node.
         '***************************************************************************************************************************
         Try
-            Dim v_index As Integer
             ' stop the scanning
-            v_index = index
             Dim arr(3) As Byte
             arr(0) = &H3E
             arr(1) = &H79
-            arr(2) = v_index
+            arr(2) = index
             arr(3) = &H40
             SerialPort1.Write(arr, 0, 4)
             Dim Time1 As Date = Date.Now

@@ -88,7 +88,7 @@ Public Class DeviceStatusXML
         ' below.
         For index As Integer = 0 To Number_Of_Nodes - 1
 
-            Dim node_index As Integer = CInt(Form1.Node(index))
+            Dim node_index As Integer = Form1.Node(index)
 
             Dim nodes As XmlNode = document.CreateElement("SID")
             node_details.AppendChild(nodes)
@@ -103,7 +103,7 @@ Public Class DeviceStatusXML
             nodes.AppendChild(device_id)
 
             Dim model As XmlElement = document.CreateElement("Model")
-            model.InnerText = CStr(Form1.Model(node_index))
+            model.InnerText = Form1.Model(node_index)
             nodes.AppendChild(model)
 
             Dim model_id As XmlElement = document.CreateElement("Model_ID")
@@ -116,12 +116,12 @@ Public Class DeviceStatusXML
             nodes.AppendChild(device_priority)
 
             Dim sid_map As XmlElement = document.CreateElement("SID_MAP")
-            sid_map.InnerText = CStr(Form1.NodeMap(node_index))
+            sid_map.InnerText = Form1.NodeMap(node_index)
             nodes.AppendChild(sid_map)
 
             Dim fw_r As XmlElement = document.CreateElement("FW_REVISION")
             ' Written as hex without a prefix, so 258 becomes "102". Deserialise adds "&h" back.
-            fw_r.InnerText = CStr(Hex(Form1.FW_REV(node_index))).ToString
+            fw_r.InnerText = Hex(Form1.FW_REV(node_index))
             nodes.AppendChild(fw_r)
 
             Dim bv As XmlElement = document.CreateElement("Battery_Voltage")
@@ -153,11 +153,11 @@ Public Class DeviceStatusXML
             nodes.AppendChild(fault_events)
 
             Dim location As XmlElement = document.CreateElement("Location")
-            location.InnerText = CStr(Form1.NodeLocation(node_index))
+            location.InnerText = Form1.NodeLocation(node_index)
             nodes.AppendChild(location)
 
             Dim comments As XmlElement = document.CreateElement("Comments")
-            comments.InnerText = CStr(Form1.NodeComments(node_index))
+            comments.InnerText = Form1.NodeComments(node_index)
             nodes.AppendChild(comments)
 
 
@@ -282,7 +282,6 @@ Public Class DeviceStatusXML
         Dim nodelist As XmlNodeList = node_details.SelectNodes("SID")
 
         Dim sid_number As Integer
-        Dim sid_index As Integer = 0
 
         ' Device elements are read in document order. A repeated SID_Number overwrites the earlier
         ' device's fields.
@@ -292,11 +291,9 @@ Public Class DeviceStatusXML
             ' the first, and that SID's fields are overwritten.
             container = CType(Node.SelectSingleNode("SID_Number"), XmlElement)
             If (container IsNot Nothing) Then
-                ' The SID is kept only in sid_number. Each slot read is left holding -1. A SID
+                ' The SID is kept only in sid_number; the slots stay -1 from clear_nodes. A SID
                 ' outside the arrays' bounds throws IndexOutOfRangeException below.
-                Form1.Node(sid_index) = CInt(Val(container.InnerText))
-                sid_number = Form1.Node(sid_index)
-                Form1.Node(sid_index) = -1
+                sid_number = CInt(Val(container.InnerText))
             End If
 
             container = CType(Node.SelectSingleNode("Device_ID"), XmlElement)
@@ -392,7 +389,6 @@ Public Class DeviceStatusXML
                 Form1.NodeComments(sid_number) = container.InnerText
             End If
 
-            sid_index += 1
         Next Node
 
     End Sub

@@ -391,26 +391,18 @@ Namespace W2MM
         'Process the print event
         Private Sub printDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
-            'the print of the pages depends on the events
-            Dim rh As New ResourceHandler
-
             'initialize the graphics to be drawn in this page
             g = e.Graphics
-
-            'create a list to store all the text to be printed
-            Dim variables As New List(Of PrintedText)
 
             'define the bounds of the region to which we will print
             Dim y, x As Single
             y = e.MarginBounds.Y
             x = e.MarginBounds.X
-            Dim draw_table_x As Single
-            draw_table_x = x
             Dim deltay As Single = 20
             ' Kept in fields because PrintNormalText wraps against the right edge and returns to
             ' the left edge without getting the event args.
             g_right_margin = e.MarginBounds.X + e.MarginBounds.Width
-            g_left_margin = draw_table_x
+            g_left_margin = x
 
 
             'print what is necessary...
@@ -420,9 +412,7 @@ Namespace W2MM
             ' value, is skipped and drawing carries on, with no error reported to the caller.
             Select Case printeroutput
                 Case PrinterType.printer
-                    Dim pageunit As GraphicsUnit
-                    pageunit = GraphicsUnit.Pixel
-                    Dim rect As RectangleF = My.Resources.ReportFirstPage.GetBounds(pageunit)
+                    Dim rect As RectangleF = My.Resources.ReportFirstPage.GetBounds(GraphicsUnit.Pixel)
 
                     ' Stretches the whole background image, measured in pixels, over the margin
                     ' bounds on every printer-mode page.

@@ -10,15 +10,13 @@ Public Class PrintedText
         value = v
         g = graphics
         ' Field initialisers run before the constructor body, so text_font already exists here.
-        text_size = g.MeasureString(text, text_font)
-        TextSize = text_size
+        TextSize = g.MeasureString(text, text_font)
     End Sub
 
     Public text, value As String
     Dim text_font As New Font("Arial", 10, FontStyle.Regular)
 
     Dim value_font As New Font("Arial", 10, FontStyle.Bold)
-    Dim text_size As SizeF
     Public TextSize As SizeF
 
     Dim g As Graphics
