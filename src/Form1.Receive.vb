@@ -2,7 +2,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     '*************************************************************************************************************
-    '   Receive: the frames the mesh monitor sends back (shared/serial-protocol.md). Mono never raises
+    '   Receive: the frames the mesh monitor sends back. Mono never raises
     '   SerialPort.DataReceived, so Timer1 polls the port on the UI thread while Comms_Flag is set.
     '*************************************************************************************************************
 

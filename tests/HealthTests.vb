@@ -1,4 +1,4 @@
-''' <summary>The health check against the monitor stand-in (job 13).</summary>
+''' <summary>The health check against the monitor stand-in.</summary>
 Public Class HealthTests
 
     Private Function Led(ByVal sid As Integer, ByVal j As Integer) As Image

@@ -1,4 +1,4 @@
-''' <summary>The Command and Network Organise menus against the monitor stand-in (jobs 7, 11, 12).</summary>
+''' <summary>The Command and Network Organise menus against the monitor stand-in.</summary>
 Public Class MenuCommandTests
 
     <OneTimeSetUp>

@@ -1,4 +1,4 @@
-''' <summary>The node dialog's commands against the monitor stand-in (jobs 9 and 10).</summary>
+''' <summary>The node dialog's commands against the monitor stand-in.</summary>
 Public Class NodeCommandTests
     Private Dialog As Node_Commands
 

@@ -1,4 +1,4 @@
-''' <summary>The network search and its joins against the monitor stand-in (job 20).</summary>
+''' <summary>The network search and its joins against the monitor stand-in.</summary>
 Public Class SearchTests
     Private Search As NetworkSearchForm
 

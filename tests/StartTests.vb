@@ -1,4 +1,4 @@
-''' <summary>The start and the parts the build issue added: Form4, ResourceHandler, Form2.</summary>
+''' <summary>The start, the progress dialog (Form4), the texts (ResourceHandler) and Serial Port > Setup (Form2).</summary>
 Public Class StartTests
 
     <Test>

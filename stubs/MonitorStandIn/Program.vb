@@ -1,6 +1,6 @@
 ' MonitorStandIn: a stand-in for the mesh monitor device (the W2MM box on the serial line), for
 ' running and testing the program here, where the box can't be had. Not part of the program.
-' It speaks the frames of /work/shared/serial-protocol.md on one side of a pty pair that
+' It speaks the monitor's serial frames on one side of a pty pair that
 ' stubs/monitor-line.sh makes with socat; the program opens the other side as a serial port.
 '
 ' Usage: mono MonitorStandIn.exe --port PTY [--period SECONDS]
