@@ -152,18 +152,18 @@ Partial Public Class Form1
         Private Sub DrawRoundedRectangle(ByVal g As Graphics, ByVal rect_X As Integer, ByVal rect_Y As Integer, ByVal rect_Width As Integer, ByVal rect_Height As Integer, ByVal rect_Cornerdiameter As Integer)
 
             Dim rectangle As New RectangleF(rect_X, rect_Y, rect_Width, rect_Height)
-            Dim diameter As New RectangleF(rectangle.Location, New SizeF(rect_Cornerdiameter, rect_Cornerdiameter)) 'CreatessquareatlocationofrectanglewithwidthandheightofCornerdiameter.
-            g.DrawArc(System.Drawing.Pens.Orange, diameter, 180, 90) 'DrawsarcfrompositionofxandyofRoundedRectangle 
-            g.DrawLine(System.Drawing.Pens.Orange, rect_X + CInt(rect_Cornerdiameter / 2), rect_Y, rect_X + rect_Width - CInt(rect_Cornerdiameter / 2), rect_Y) 'Drawstopline 
+            Dim diameter As New RectangleF(rectangle.Location, New SizeF(rect_Cornerdiameter, rect_Cornerdiameter)) 'Creates a square at the location of the rectangle, with width and height of Cornerdiameter.
+            g.DrawArc(System.Drawing.Pens.Orange, diameter, 180, 90) 'Draws the arc from the x and y position of the rounded rectangle
+            g.DrawLine(System.Drawing.Pens.Orange, rect_X + CInt(rect_Cornerdiameter / 2), rect_Y, rect_X + rect_Width - CInt(rect_Cornerdiameter / 2), rect_Y) 'Draws the top line
             diameter.X = rectangle.Right - rect_Cornerdiameter
-            g.DrawArc(System.Drawing.Pens.Orange, diameter, 270, 90) 'DrawstopRightarc 
-            g.DrawLine(System.Drawing.Pens.Orange, rect_X + rect_Width, rect_Y + CInt(rect_Cornerdiameter / 2), rect_X + rect_Width, rect_Y + rect_Height - CInt(rect_Cornerdiameter / 2)) 'Drawsrightline 
+            g.DrawArc(System.Drawing.Pens.Orange, diameter, 270, 90) 'Draws the top right arc
+            g.DrawLine(System.Drawing.Pens.Orange, rect_X + rect_Width, rect_Y + CInt(rect_Cornerdiameter / 2), rect_X + rect_Width, rect_Y + rect_Height - CInt(rect_Cornerdiameter / 2)) 'Draws the right line
             diameter.Y = rectangle.Bottom - rect_Cornerdiameter
-            g.DrawArc(System.Drawing.Pens.Orange, diameter, 0, 90) 'DrawsbottomRightarc 
-            g.DrawLine(System.Drawing.Pens.Orange, rect_X + CInt(rect_Cornerdiameter / 2), rect_Y + rect_Height, rect_X + rect_Width - CInt(rect_Cornerdiameter / 2), rect_Y + rect_Height) 'Drawsbottomline 
+            g.DrawArc(System.Drawing.Pens.Orange, diameter, 0, 90) 'Draws the bottom right arc
+            g.DrawLine(System.Drawing.Pens.Orange, rect_X + CInt(rect_Cornerdiameter / 2), rect_Y + rect_Height, rect_X + rect_Width - CInt(rect_Cornerdiameter / 2), rect_Y + rect_Height) 'Draws the bottom line
             diameter.X = rectangle.Left
-            g.DrawArc(System.Drawing.Pens.Orange, diameter, 90, 90) 'DrawsbottomLeftarc 
-            g.DrawLine(System.Drawing.Pens.Orange, rect_X, rect_Y + CInt(rect_Cornerdiameter / 2), rect_X, rect_Y + rect_Height - CInt(rect_Cornerdiameter / 2)) 'Drawsleftline 
+            g.DrawArc(System.Drawing.Pens.Orange, diameter, 90, 90) 'Draws the bottom left arc
+            g.DrawLine(System.Drawing.Pens.Orange, rect_X, rect_Y + CInt(rect_Cornerdiameter / 2), rect_X, rect_Y + rect_Height - CInt(rect_Cornerdiameter / 2)) 'Draws the left line
         End Sub
     End Class
 

@@ -19,8 +19,6 @@ Public Class DeviceStatusXML
 
 
     Public Sub Serialise()
-        Dim culture_de As New CultureInfo("de")
-        Dim culture_en As New CultureInfo("en")
         document = New XmlDocument
 
         '
