@@ -174,45 +174,45 @@ Module Module1
         ' The four arrays in each table are parallel: entry k of Name, Pass, Fail and Spaces
         ' describe the same position. Every table has 16 entries. "NA" positions have empty Pass
         ' and Fail text.
-        status(0).Name = {"ADCStatus", "TemperatureDiode", "SDBatteryLevel", "BatteryImpedance", "ChamberStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "ThermoptekStatus", "NA", "NA", "NA"}
-        status(0).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "Ok", "", "", ""}
-        status(0).Fail = {"Failed", "Failed", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "Failed", "", "", ""}
-        status(0).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
+        status(Device_Type.SMOKE).Name = {"ADCStatus", "TemperatureDiode", "SDBatteryLevel", "BatteryImpedance", "ChamberStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "ThermoptekStatus", "NA", "NA", "NA"}
+        status(Device_Type.SMOKE).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "Ok", "", "", ""}
+        status(Device_Type.SMOKE).Fail = {"Failed", "Failed", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "Failed", "", "", ""}
+        status(Device_Type.SMOKE).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
 
-        status(1).Name = {"ADCStatus", "TemperatureDiode", "SDBatteryLevel", "BatteryImpedance", "ChamberStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "ThermoptekStatus", "InterlinkInterferenceStatus", "SounderStatus", "FuseStatus"}
-        status(1).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok"}
-        status(1).Fail = {"Failed", "Failed", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "Failed", "Failed", "Failed", "Failed"}
-        status(1).Spaces = {1, 1, 1, 1, 1, 1, 1, 1, 2, 1, 1, 1, 1, 1, 1, 1}
+        status(Device_Type.ACSMOKE).Name = {"ADCStatus", "TemperatureDiode", "SDBatteryLevel", "BatteryImpedance", "ChamberStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "ThermoptekStatus", "InterlinkInterferenceStatus", "SounderStatus", "FuseStatus"}
+        status(Device_Type.ACSMOKE).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok"}
+        status(Device_Type.ACSMOKE).Fail = {"Failed", "Failed", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "Failed", "Failed", "Failed", "Failed"}
+        status(Device_Type.ACSMOKE).Spaces = {1, 1, 1, 1, 1, 1, 1, 1, 2, 1, 1, 1, 1, 1, 1, 1}
 
-        status(2).Name = {"ADCStatus", "NA", "SDBatteryLevel", "BatteryImpedance", "ThermistorStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "NA", "NA", "NA"}
-        status(2).Pass = {"Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "", "", "", ""}
-        status(2).Fail = {"Failed", "", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "", "", "", ""}
-        status(2).Spaces = {2, 1, 1, 1, 1, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
+        status(Device_Type.HEAT).Name = {"ADCStatus", "NA", "SDBatteryLevel", "BatteryImpedance", "ThermistorStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "NA", "NA", "NA"}
+        status(Device_Type.HEAT).Pass = {"Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "", "", "", ""}
+        status(Device_Type.HEAT).Fail = {"Failed", "", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "", "", "", ""}
+        status(Device_Type.HEAT).Spaces = {2, 1, 1, 1, 1, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
 
-        status(3).Name = {"ADCStatus", "NA", "SDBatteryLevel", "BatteryImpedance", "ThermistorStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "InterlinkInterferenceStatus", "SounderStatus", "FuseStatus"}
-        status(3).Pass = {"Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok"}
-        status(3).Fail = {"Failed", "", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "", "Failed", "Failed", "Failed"}
-        status(3).Spaces = {2, 1, 1, 1, 1, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
+        status(Device_Type.ACHEAT).Name = {"ADCStatus", "NA", "SDBatteryLevel", "BatteryImpedance", "ThermistorStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "NA", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "InterlinkInterferenceStatus", "SounderStatus", "FuseStatus"}
+        status(Device_Type.ACHEAT).Pass = {"Ok", "", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok", "", "Ok", "Ok", "Ok"}
+        status(Device_Type.ACHEAT).Fail = {"Failed", "", "LOW", "High", "Degraded", "Corrupted", "Failed", "LOW", "", "Overflow", "Failed", "Overflow", "", "Failed", "Failed", "Failed"}
+        status(Device_Type.ACHEAT).Spaces = {2, 1, 1, 1, 1, 1, 2, 1, 2, 2, 2, 1, 1, 2, 2, 2}
 
-        status(4).Name = {"ADCStatus1", "TemperatureDiode1", "SDBatteryLevel", "BatteryImpedance1", "VrefStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "SensorOpenCirc", "SensorShortCirc", "EOLState", "TempCalState", "BatteryLife"}
-        status(4).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "No", "No", "No", "Ok", "Ok"}
-        status(4).Fail = {"Failed", "Failed", "LOW", "High", "LOW", "Corrupted", "Failed", "LOW", "Overflow", "Failed", "Overflow", "Yes", "Yes", "Yes", "Failed", "Ended"}
-        status(4).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 1, 1, 1, 2, 1, 2}
+        status(Device_Type.CO).Name = {"ADCStatus1", "TemperatureDiode1", "SDBatteryLevel", "BatteryImpedance1", "VrefStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "SensorOpenCirc", "SensorShortCirc", "EOLState", "TempCalState", "BatteryLife"}
+        status(Device_Type.CO).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "No", "No", "No", "Ok", "Ok"}
+        status(Device_Type.CO).Fail = {"Failed", "Failed", "LOW", "High", "LOW", "Corrupted", "Failed", "LOW", "Overflow", "Failed", "Overflow", "Yes", "Yes", "Yes", "Failed", "Ended"}
+        status(Device_Type.CO).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 1, 1, 1, 2, 1, 2}
 
-        status(5).Name = {"ADCStatus", "TemperatureSensor", "SDBatteryLevel", "BatteryImpedance", "VrefStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "NA", "NA", "NA", "NA"}
-        status(5).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "", "", "", ""}
-        status(5).Fail = {"Failed", "Failed", "LOW", "High", "LOW", "Corrupted", "Failed", "LOW", "Overflow", "Failed", "Overflow", "", "", "", "", ""}
-        status(5).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 1, 1, 1, 2, 2, 2}
+        status(Device_Type.WETA).Name = {"ADCStatus", "TemperatureSensor", "SDBatteryLevel", "BatteryImpedance", "VrefStatus", "CalibrationStatus", "RMStatus", "RMBatteryLevel", "SPIBufferStatus", "EEPROMStatus", "EEPROMBufferStatus", "NA", "NA", "NA", "NA", "NA"}
+        status(Device_Type.WETA).Pass = {"Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "Ok", "", "", "", "", ""}
+        status(Device_Type.WETA).Fail = {"Failed", "Failed", "LOW", "High", "LOW", "Corrupted", "Failed", "LOW", "Overflow", "Failed", "Overflow", "", "", "", "", ""}
+        status(Device_Type.WETA).Spaces = {2, 1, 1, 1, 2, 1, 2, 1, 2, 2, 1, 1, 1, 2, 2, 2}
 
-        status(6).Name = {"MissingNeighbour", "PadDetected", "PadStatus", "RemoteFault", "BatteryStatus", "RadioStatus", "RemoteOffBase", "RemoteBatteryFault", "MissingNeighbour", "ACStatus", "BatteryStatus", "PadStatus", "NA", "NA", "NA", "ACConnected"}
-        status(6).Pass = {"No", "Yes", "Ok", "No", "Ok", "Ok", "No", "No", "No", "Ok", "Ok", "Ok", "", "", "", "Yes"}
-        status(6).Fail = {"Yes", "No", "Failed", "Yes", "Failed", "Failed", "Yes", "Yes", "Yes", "Failed", "Failed", "Failed", "", "", "", "No"}
-        status(6).Spaces = {1, 2, 2, 2, 2, 2, 1, 1, 1, 2, 2, 2, 2, 2, 2, 2}
+        status(Device_Type.SVP).Name = {"MissingNeighbour", "PadDetected", "PadStatus", "RemoteFault", "BatteryStatus", "RadioStatus", "RemoteOffBase", "RemoteBatteryFault", "MissingNeighbour", "ACStatus", "BatteryStatus", "PadStatus", "NA", "NA", "NA", "ACConnected"}
+        status(Device_Type.SVP).Pass = {"No", "Yes", "Ok", "No", "Ok", "Ok", "No", "No", "No", "Ok", "Ok", "Ok", "", "", "", "Yes"}
+        status(Device_Type.SVP).Fail = {"Yes", "No", "Failed", "Yes", "Failed", "Failed", "Yes", "Yes", "Yes", "Failed", "Failed", "Failed", "", "", "", "No"}
+        status(Device_Type.SVP).Spaces = {1, 2, 2, 2, 2, 2, 1, 1, 1, 2, 2, 2, 2, 2, 2, 2}
 
-        status(7).Name = {"MissingNeighbour", "NA", "NA", "RemoteFault", "BatteryStatus", "RadioStatus", "RemoteOffBase", "RemoteBatteryFault", "MissingNeighbour", "ACStatus", "BatteryStatus", "NA", "NA", "NA", "NA", "ACConnected"}
-        status(7).Pass = {"No", "", "", "No", "Ok", "Ok", "No", "No", "No", "Ok", "Ok", "", "", "", "", "Yes"}
-        status(7).Fail = {"Yes", "", "", "Yes", "Failed", "Failed", "Yes", "Yes", "Yes", "Failed", "Failed", "", "", "", "", "No"}
-        status(7).Spaces = {1, 2, 2, 2, 2, 2, 1, 1, 1, 2, 2, 2, 2, 2, 2, 2}
+        status(Device_Type.LFS).Name = {"MissingNeighbour", "NA", "NA", "RemoteFault", "BatteryStatus", "RadioStatus", "RemoteOffBase", "RemoteBatteryFault", "MissingNeighbour", "ACStatus", "BatteryStatus", "NA", "NA", "NA", "NA", "ACConnected"}
+        status(Device_Type.LFS).Pass = {"No", "", "", "No", "Ok", "Ok", "No", "No", "No", "Ok", "Ok", "", "", "", "", "Yes"}
+        status(Device_Type.LFS).Fail = {"Yes", "", "", "Yes", "Failed", "Failed", "Yes", "Yes", "Yes", "Failed", "Failed", "", "", "", "", "No"}
+        status(Device_Type.LFS).Spaces = {1, 2, 2, 2, 2, 2, 1, 1, 1, 2, 2, 2, 2, 2, 2, 2}
 
         ' There are 14 models. Count must keep one slot per model.
         CurrentNetworkNodes.Model = {"WSM-1", "WST-630", "W2-CO-10X", "W2-SVP-630", "W2-LFS-630", "IFG-100", "IFG-200", "WHT-630", "WHM-1", "W2-TSL", "WETA-10X", "ST-630-DE", "Gateway", "WST-632"}
