@@ -5,7 +5,7 @@
 Public Class Form5
     Inherits Form
 
-    Friend WithEvents TextBox1 As New TextBox
+    Friend WithEvents TextBox1 As New MessagesTextBox
 
     Public Sub New()
         Text = "Messages"
@@ -24,4 +24,28 @@ Public Class Form5
             Hide()
         End If
     End Sub
+
+    ''' <summary>
+    ''' The messages text box. The writers set its whole text, new lines in front of the old, and
+    ''' Mono's text box measures every line again on each whole set once it has a handle: a new
+    ''' text that ends with the one it holds has only its new part put in front.
+    ''' </summary>
+    Friend Class MessagesTextBox
+        Inherits TextBox
+
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                Dim held As String = MyBase.Text
+                If held.Length > 0 AndAlso value IsNot Nothing AndAlso value.EndsWith(held, StringComparison.Ordinal) Then
+                    [Select](0, 0)
+                    SelectedText = value.Substring(0, value.Length - held.Length)
+                Else
+                    MyBase.Text = value
+                End If
+            End Set
+        End Property
+    End Class
 End Class

@@ -62,6 +62,19 @@ Public Class ScreenTests
         Assert.That(Messages.Last(), Does.StartWith("Learn In Process."))
         Main.MessagesToolStripMenuItem.PerformClick()
         Assert.That(MyProject.Forms.Form5.Visible, Iz.True)
+        ' In the shown window, one more line in front of a long text takes under a tenth of the
+        ' time that setting that text whole takes, and the whole text still reads back.
+        Dim box As TextBox = MyProject.Forms.Form5.TextBox1
+        Dim frames As String = String.Concat(Enumerable.Repeat("RX>" & vbCrLf & "0xD0 0x05 0x32 0x81" & vbCrLf, 1000))
+        box.Text = ""
+        Dim whole = Diagnostics.Stopwatch.StartNew()
+        box.Text = frames
+        whole.Stop()
+        Dim head = Diagnostics.Stopwatch.StartNew()
+        box.Text = "TX>" & vbCrLf & ">M" & vbCrLf & box.Text
+        head.Stop()
+        Assert.That(box.Text, Iz.EqualTo("TX>" & vbCrLf & ">M" & vbCrLf & frames))
+        Assert.That(head.Elapsed.TotalMilliseconds, Iz.LessThan(whole.Elapsed.TotalMilliseconds / 10))
         MyProject.Forms.Form5.Close()
         Assert.That(MyProject.Forms.Form5.IsDisposed, Iz.False)
     End Sub
