@@ -28,7 +28,8 @@ Public Class Form5
     ''' <summary>
     ''' The messages text box. The writers set its whole text, new lines in front of the old, and
     ''' Mono's text box measures every line again on each whole set once it has a handle: a new
-    ''' text that ends with the one it holds has only its new part put in front.
+    ''' text that ends with the one it holds has only its new part put in front. Mono repaints only
+    ''' the inserted lines, so the box is repainted for the lines that moved down.
     ''' </summary>
     Friend Class MessagesTextBox
         Inherits TextBox
@@ -42,6 +43,7 @@ Public Class Form5
                 If held.Length > 0 AndAlso value IsNot Nothing AndAlso value.EndsWith(held, StringComparison.Ordinal) Then
                     [Select](0, 0)
                     SelectedText = value.Substring(0, value.Length - held.Length)
+                    Invalidate()
                 Else
                     MyBase.Text = value
                 End If
