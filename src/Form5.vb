@@ -29,17 +29,19 @@ Public Class Form5
     ''' The messages text box. The writers set its whole text, new lines in front of the old, and
     ''' Mono's text box measures every line again on each whole set once it has a handle: a new
     ''' text that ends with the one it holds has only its new part put in front. Mono repaints only
-    ''' the inserted lines, so the box is repainted for the lines that moved down.
+    ''' the inserted lines, so the box is repainted for the lines that moved down. The text is read
+    ''' back as it was set: Mono builds it again from all its lines on each read.
     ''' </summary>
     Friend Class MessagesTextBox
         Inherits TextBox
 
+        Private held As String = ""
+
         Public Overrides Property Text As String
             Get
-                Return MyBase.Text
+                Return held
             End Get
             Set(ByVal value As String)
-                Dim held As String = MyBase.Text
                 If held.Length > 0 AndAlso value IsNot Nothing AndAlso value.EndsWith(held, StringComparison.Ordinal) Then
                     [Select](0, 0)
                     SelectedText = value.Substring(0, value.Length - held.Length)
@@ -47,6 +49,7 @@ Public Class Form5
                 Else
                     MyBase.Text = value
                 End If
+                held = If(value, "")
             End Set
         End Property
     End Class

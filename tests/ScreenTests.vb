@@ -63,7 +63,7 @@ Public Class ScreenTests
         Main.MessagesToolStripMenuItem.PerformClick()
         Assert.That(MyProject.Forms.Form5.Visible, Iz.True)
         ' In the shown window, one more line in front of a long text takes under a tenth of the
-        ' time that setting that text whole takes, and the whole text still reads back.
+        ' time that setting that text whole takes; the box shows the whole text and reads it back.
         Dim box As TextBox = MyProject.Forms.Form5.TextBox1
         Dim frames As String = String.Concat(Enumerable.Repeat("RX>" & vbCrLf & "0xD0 0x05 0x32 0x81" & vbCrLf, 1000))
         box.Text = ""
@@ -74,6 +74,7 @@ Public Class ScreenTests
         box.Text = "TX>" & vbCrLf & ">M" & vbCrLf & box.Text
         head.Stop()
         Assert.That(box.Text, Iz.EqualTo("TX>" & vbCrLf & ">M" & vbCrLf & frames))
+        Assert.That(String.Join(vbCrLf, box.Lines), Iz.EqualTo(box.Text))
         Assert.That(head.Elapsed.TotalMilliseconds, Iz.LessThan(whole.Elapsed.TotalMilliseconds / 10))
         MyProject.Forms.Form5.Close()
         Assert.That(MyProject.Forms.Form5.IsDisposed, Iz.False)
